@@ -64,10 +64,10 @@ namespace MindFusion.Charting.WinForms
 			chart.BarWidth = 30f;
 			chart.Depth3D = 20;
 
-			chart.XAxisSettings.LabelType = AxisLabelType.MajorLabel;
-			chart.XAxisSettings.DefaultAxisLabelType = MindFusion.Charting.AxisLabelType.MajorLabel;
+			chart.XAxisSettings.LabelType = AxisLabelType.CustomText;
+			chart.XAxisSettings.DefaultAxisLabelType = MindFusion.Charting.AxisLabelType.CustomText;
 
-			chart.YAxisSettings.LabelType = AxisLabelType.Values;
+			chart.YAxisSettings.LabelType = AxisLabelType.AutoScale;
 			chart.YAxisSettings.DrawZero = true;
 			chart.YAxisSettings.DefaultDrawZero = true;
 

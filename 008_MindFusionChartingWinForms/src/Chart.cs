@@ -14,6 +14,7 @@ using MindFusion.Drawing;
 using MindFusion.Charting.Design;
 using System.Drawing.Drawing2D;
 using MindFusion.Charting;
+using TextureBrush = System.Drawing.TextureBrush;
 
 namespace MindFusion.Charting.WinForms
 {

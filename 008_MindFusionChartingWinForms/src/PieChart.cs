@@ -45,7 +45,7 @@ namespace MindFusion.Charting.WinForms
 			// data is assigned or bound. The outer labels show values and the inner labels show
 			// percentages.
 			chart.OuterLabelType = MindFusion.Charting.LabelType.Data;
-			chart.InnerLabelType = MindFusion.Charting.LabelType.Percentage;
+			chart.InnerLabelType = MindFusion.Charting.LabelType.Percents;
 			chart.Data = new double[]{100.0, 60.0, 90.500, 73.33, 12.8};
 			chart.OuterLabels = new string[]{"Set 1", "Set 2", "Set 3", "Set 4", "Set 5"};
 

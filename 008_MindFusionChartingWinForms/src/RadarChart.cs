@@ -68,7 +68,7 @@ namespace MindFusion.Charting.WinForms
 			chart.OuterLabels = new string[]{"Team 1", "Team 2", "Team 3", 
 				"Team 4", "Team 5"};
 			chart.OuterAxisLabelType = AxisLabelType.CustomText;
-			chart.OuterLabelFormat = NumberFormat.Fixed_point_2Digits;
+			chart.OuterLabelFormat = NumberFormat.Fixed_point;
 			chart.InnerAxisLabelType = AxisLabelType.AutoScale;
 			// With MinValue 0, MaxValue 100 and Span 20, the inner axis is divided at 0, 20, 40,
 			// 60, 80 and 100. These match the DefaultValue attributes on the properties.

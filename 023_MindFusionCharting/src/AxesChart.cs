@@ -1602,7 +1602,7 @@ namespace MindFusion.Charting
         {
             // On bar charts the category axis keeps the exact magnitude, so bar slots are not
             // padded.
-            if (this.ChartType == ChartType.Bar)
+            if (this.ChartType == ChartTypes.Bar)
             {
                 if (axisType == AxisType.XAxis && !this.horizontal)
                 {
@@ -1871,7 +1871,7 @@ namespace MindFusion.Charting
         /// </summary>
         internal void AddSummaryValues()
         {
-            if (ChartType == ChartType.Bar)
+            if (ChartType == ChartTypes.Bar)
             {
                 if (horizontal)
                 {

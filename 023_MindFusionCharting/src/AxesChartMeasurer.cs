@@ -48,11 +48,11 @@ namespace MindFusion.Charting
 		{
 			// The first branch whose label type and axis both match wins. An axis type with no
 			// matching label type prepares nothing and leaves its data unchanged.
-			if (chart.XAxisSettings.LabelType == AxisLabelType.Auto && axisType == AxisType.XAxis)
+			if (chart.XAxisSettings.LabelType == AxisLabelType.AutoScale && axisType == AxisType.XAxis)
 				PrepareXAutoScaleData();
-			else if (chart.YAxisSettings.LabelType == AxisLabelType.Auto && axisType == AxisType.YAxis)
+			else if (chart.YAxisSettings.LabelType == AxisLabelType.AutoScale && axisType == AxisType.YAxis)
 				PrepareYAutoScaleData();
-			else if (chart.Y2AxisSettings.LabelType == AxisLabelType.Auto && axisType == AxisType.Y2Axis)
+			else if (chart.Y2AxisSettings.LabelType == AxisLabelType.AutoScale && axisType == AxisType.Y2Axis)
 				PrepareY2AutoScaleData();
 			else if (chart.XAxisSettings.LabelType == AxisLabelType.ChartData && axisType == AxisType.XAxis)
 				PrepareXChartData();
@@ -82,7 +82,7 @@ namespace MindFusion.Charting
 		{
 			ArrayList toCalc = new ArrayList(axDelimiters.Length);
 
-			if (axisType == AxisType.XAxis && chart.XAxisSettings.LabelType == AxisLabelType.Auto)
+			if (axisType == AxisType.XAxis && chart.XAxisSettings.LabelType == AxisLabelType.AutoScale)
 			{
 				for (int i = 0; i < axDelimiters.Length; i++)
 				{
@@ -95,7 +95,7 @@ namespace MindFusion.Charting
 				chart.XDataSize.Height += chart.XAxisSettings.LabelOffset;
 				chart.XDataSize.Height += chart.xDivMarkerLength;
 			}
-			else if (axisType == AxisType.YAxis && chart.YAxisSettings.LabelType == AxisLabelType.Auto)
+			else if (axisType == AxisType.YAxis && chart.YAxisSettings.LabelType == AxisLabelType.AutoScale)
 			{
 				for (int i = 0; i < axDelimiters.Length; i++)
 				{
@@ -108,7 +108,7 @@ namespace MindFusion.Charting
 				chart.YDataSize.Width += chart.YAxisSettings.LabelOffset;
 				chart.YDataSize.Width += chart.yDivMarkerLength;
 			}
-			else if (axisType == AxisType.Y2Axis && chart.Y2AxisSettings.LabelType == AxisLabelType.Auto)
+			else if (axisType == AxisType.Y2Axis && chart.Y2AxisSettings.LabelType == AxisLabelType.AutoScale)
 			{
 				for (int i = 0; i < axDelimiters.Length; i++)
 				{
@@ -180,17 +180,17 @@ namespace MindFusion.Charting
 		{
 			float axisSize = 0;
 
-			if (axisType == AxisType.XAxis && chart.XAxisSettings.LabelType == AxisLabelType.Auto)
+			if (axisType == AxisType.XAxis && chart.XAxisSettings.LabelType == AxisLabelType.AutoScale)
 			{
 				// Each automatic delimiter gets its label extent plus 10 units of gap. For
 				// example, 5 delimiters with 40-wide labels give 5 * 50 = 250.
 				axisSize = axDelimiters.Length * (chart.XDataSize.Width + 10);
 			}
-			else if (axisType == AxisType.YAxis && chart.YAxisSettings.LabelType == AxisLabelType.Auto)
+			else if (axisType == AxisType.YAxis && chart.YAxisSettings.LabelType == AxisLabelType.AutoScale)
 			{
 				axisSize = axDelimiters.Length * (chart.YDataSize.Height + 10);
 			}
-			else if (axisType == AxisType.Y2Axis && chart.Y2AxisSettings.LabelType == AxisLabelType.Auto)
+			else if (axisType == AxisType.Y2Axis && chart.Y2AxisSettings.LabelType == AxisLabelType.AutoScale)
 			{
 				axisSize = axDelimiters.Length * (chart.Y2DataSize.Height + 10);
 			}
@@ -317,7 +317,7 @@ namespace MindFusion.Charting
 					}
 
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 
@@ -433,7 +433,7 @@ namespace MindFusion.Charting
 						}
 					}
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -521,7 +521,7 @@ namespace MindFusion.Charting
 						}
 					}
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -624,7 +624,7 @@ namespace MindFusion.Charting
 					}
 
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -726,7 +726,7 @@ namespace MindFusion.Charting
 						}
 					}
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -847,7 +847,7 @@ namespace MindFusion.Charting
 						}
 					}
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -925,7 +925,7 @@ namespace MindFusion.Charting
 					}
 
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -1000,7 +1000,7 @@ namespace MindFusion.Charting
 						}
 					}
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -1090,7 +1090,7 @@ namespace MindFusion.Charting
 						}
 					}
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -1186,7 +1186,7 @@ namespace MindFusion.Charting
 						}
 					}
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -1289,7 +1289,7 @@ namespace MindFusion.Charting
 						}
 					}
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -1395,7 +1395,7 @@ namespace MindFusion.Charting
 						}
 					}
 					//a "hack" for the column chart
-					if (chart.MultiColored && chart.ChartType == ChartTypes.Columns && brushIndex != -1)
+					if (chart.MultiColored && chart.ChartType == ChartTypes.Bar && brushIndex != -1)
 						brushIndex++;
 				}
 				//a "hack" for the line chart
@@ -1434,7 +1434,7 @@ namespace MindFusion.Charting
 			ArrayList values = new ArrayList(1);
 			// Auto and ChartData measure numbers, CustomText measures text, and Empty measures an
 			// empty list, which gives whatever CalculateLongestTextSize returns for no data.
-			if (axisLabelType == AxisLabelType.Auto ||
+			if (axisLabelType == AxisLabelType.AutoScale ||
 				axisLabelType == AxisLabelType.ChartData)
 			{
 				foreach (AxisData el in summaries)
@@ -1600,7 +1600,7 @@ namespace MindFusion.Charting
 			SizeF theSize = new SizeF(0, 0);
 
 			if ((axisType == AxisType.XAxis && chart.XAxisSettings.LabelType == AxisLabelType.ChartData) ||
-				(axisType == AxisType.XAxis && chart.XAxisSettings.LabelType == AxisLabelType.Auto))
+				(axisType == AxisType.XAxis && chart.XAxisSettings.LabelType == AxisLabelType.AutoScale))
 			{
 				for (int i = 0; i < data.Count; i++)
 				{
@@ -1623,7 +1623,7 @@ namespace MindFusion.Charting
 				theSize.Height = newHeight;
 			}
 			else if ((axisType == AxisType.YAxis && chart.YAxisSettings.LabelType == AxisLabelType.ChartData) ||
-				(axisType == AxisType.YAxis && chart.YAxisSettings.LabelType == AxisLabelType.Auto))
+				(axisType == AxisType.YAxis && chart.YAxisSettings.LabelType == AxisLabelType.AutoScale))
 			{
 				for (int i = 0; i < data.Count; i++)
 				{
@@ -1635,7 +1635,7 @@ namespace MindFusion.Charting
 				theSize = CalculateTextSize(longestLabel, chart.YAxisSettings.LabelFont);
 			}
 			else if ((axisType == AxisType.Y2Axis && chart.Y2AxisSettings.LabelType == AxisLabelType.ChartData) ||
-				(axisType == AxisType.Y2Axis && chart.Y2AxisSettings.LabelType == AxisLabelType.Auto))
+				(axisType == AxisType.Y2Axis && chart.Y2AxisSettings.LabelType == AxisLabelType.AutoScale))
 			{
 				for (int i = 0; i < data.Count; i++)
 				{

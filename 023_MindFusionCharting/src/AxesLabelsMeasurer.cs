@@ -90,7 +90,7 @@ namespace MindFusion.Charting
 			// with any other alignment value it keeps its previous location.
 			xExplLabelsRect.Size = chart.xExplLabelsSize;
 	
-			if( chart.XAxisSettings.TitleLabelAlignment == Alignment.Start )
+			if( chart.XAxisSettings.TitleLabelAlignment == Alignment.Begin )
 			{
 				if( chart.XAxisSettings.LabelAtTheAxis == true )
 					xExplLabelsRect.Location = chart.XAxis_StartCoord;
@@ -214,7 +214,7 @@ namespace MindFusion.Charting
 			if( chart.YAxisSettings.LabelAtTheAxis == false )
 				yExplLabelsRect.X = chart.XAxis_StartCoord.X;
 	
-			if( chart.YAxisSettings.TitleLabelAlignment == Alignment.Start )
+			if( chart.YAxisSettings.TitleLabelAlignment == Alignment.Begin )
 			{
 				if( chart.YAxisSettings.TitleLabelPosition == Position.Top )
 				{
@@ -301,7 +301,7 @@ namespace MindFusion.Charting
 	
 			y2ExplLabelsRect = new RectangleF( chart.Y2Axis_StartCoord, chart.y2ExplLabelsSize );
 	
-			if( chart.Y2AxisSettings.TitleLabelAlignment == Alignment.Start )
+			if( chart.Y2AxisSettings.TitleLabelAlignment == Alignment.Begin )
 			{
 				if( chart.Y2AxisSettings.TitleLabelPosition == Position.Left )
 				{	

@@ -170,7 +170,7 @@ namespace MindFusion.Charting
 			middle.LineAlignment = StringAlignment.Center;
 
 			// draw x axis labels
-			if (chart.XAxisSettings.LabelType == AxisLabelType.Auto)
+			if (chart.XAxisSettings.LabelType == AxisLabelType.AutoScale)
 			{
 				// One brush serves every label of the axis and is disposed after the loop.
 				Brush brush = chart.XAxisSettings.LabelBrush.CreateGdiBrush(chart.ChartRect);
@@ -212,7 +212,7 @@ namespace MindFusion.Charting
 			}
 
 			// draw y axis labels
-			if (chart.YAxisSettings.LabelType == AxisLabelType.Auto)
+			if (chart.YAxisSettings.LabelType == AxisLabelType.AutoScale)
 			{
 				Brush brush = chart.YAxisSettings.LabelBrush.CreateGdiBrush(chart.ChartRect);
 				foreach (AxisData ad in chart.YAxis_AxisData)
@@ -245,7 +245,7 @@ namespace MindFusion.Charting
 
 			// draw y2 axis labels
 			drawFormat.Alignment = StringAlignment.Near;
-			if (chart.Y2AxisSettings.LabelType == AxisLabelType.Auto)
+			if (chart.Y2AxisSettings.LabelType == AxisLabelType.AutoScale)
 			{
 				Brush brush = chart.Y2AxisSettings.LabelBrush.CreateGdiBrush(chart.ChartRect);
 				
@@ -305,7 +305,7 @@ namespace MindFusion.Charting
 		private SizeF calcLabelsSize(string label, LabelOrientation orientation, float angle, Font labelFont)
 		{
 			RectangleF titleLabelSize = RectangleF.Empty;
-			if (orientation == LabelOrientation.LeftToRight ||
+			if (orientation == LabelOrientation.BottomToTop ||
 				orientation == LabelOrientation.TopToBottom)
 				titleLabelSize = chart.ChartMeasurer.MeasureString(label, labelFont, 0, true, false);
 			else if (orientation == LabelOrientation.InColumn)
@@ -346,7 +346,7 @@ namespace MindFusion.Charting
 			xDivPoint = PointF.Empty;
 
 			// Drawing along the X axis
-			if (chart.XAxisSettings.TitleLabelAlignment == Alignment.Near)
+			if (chart.XAxisSettings.TitleLabelAlignment == Alignment.Begin)
 			{
 				// start point at the left
 				xLabelPoint = chart.XAxis_StartCoord;
@@ -642,7 +642,7 @@ namespace MindFusion.Charting
 					chart.YAxisSettings.TitleLabelFont);
 			SizeF divisionSize = calcLabelsSize(chart.YAxisSettings.DivisionLabel,
 				chart.YAxisSettings.TitleLabelOrientation, 0, chart.YAxisSettings.LabelFont);
-			if (chart.YAxisSettings.TitleLabelAlignment == Alignment.Near)
+			if (chart.YAxisSettings.TitleLabelAlignment == Alignment.Begin)
 			{
 				yLabelPoint = chart.YAxis_StartCoord;
 				yDivPoint = chart.YAxis_StartCoord;
@@ -905,7 +905,7 @@ namespace MindFusion.Charting
 					chart.Y2AxisSettings.TitleLabelFont);
 			SizeF divisionSize = calcLabelsSize(chart.Y2AxisSettings.DivisionLabel,
 				chart.Y2AxisSettings.TitleLabelOrientation, 0, chart.Y2AxisSettings.LabelFont);
-			if (chart.Y2AxisSettings.TitleLabelAlignment == Alignment.Near)
+			if (chart.Y2AxisSettings.TitleLabelAlignment == Alignment.Begin)
 			{
 				y2LabelPoint = chart.Y2Axis_StartCoord;
 				y2DivPoint = chart.Y2Axis_StartCoord;
@@ -1165,7 +1165,7 @@ namespace MindFusion.Charting
 				chart.g.DrawString(label, lblFont, brush, rect, stringFormat);
 				brush.Dispose();
 			}
-			else if (orientation == LabelOrientation.LeftToRight)
+			else if (orientation == LabelOrientation.BottomToTop)
 			{
 				stringFormat.FormatFlags = StringFormatFlags.DirectionVertical;
 				RectangleF rect = new RectangleF(lblLocation, lblSize);

@@ -875,7 +875,7 @@ namespace MindFusion.Charting
 		/// </summary>
 		private void CompleteAndParseYData()
 		{
-			if(this.calcYDataFormat == DataFormat.Unknown)
+			if(this.calcYDataFormat == DataFormat.Auto)
 			{
 				if (this.IsDateTime(yData))
 					this.calcYDataFormat = DataFormat.DateTime;
@@ -1121,7 +1121,7 @@ namespace MindFusion.Charting
 		/// </summary>
 		private void CompleteAndParseXData()
 		{
-			if(this.calcXDataFormat == DataFormat.Unknown)
+			if(this.calcXDataFormat == DataFormat.Auto)
 			{
 				if (this.IsDateTime(xData))
 					this.calcXDataFormat = DataFormat.DateTime;

@@ -53,14 +53,14 @@ namespace MindFusion.Charting
             if (this.chart.Horizontal)
             {
                 yWidths = new float[1];
-                measuredSize = CalculateLongestTextSize(AxisType.YAxis, this.chart.ClusterLabels);
+                measuredSize = CalculateLongestTextSize(AxisType.YAxis, (ArrayList)this.chart.ClusterLabels);
                 this.yWidths[0] = measuredSize.Width;
                 this.yWidths[0] += chart.YAxisSettings.LabelSpan;
             }
             else
             {
                 this.xHeights = new float[1];
-                SizeF aasd = CalculateLongestTextSize(AxisType.XAxis, this.chart.ClusterLabels);
+                SizeF aasd = CalculateLongestTextSize(AxisType.XAxis, (ArrayList)this.chart.ClusterLabels);
                 this.xHeights[0] = aasd.Height;
                 this.xHeights[0] += chart.XAxisSettings.LabelSpan;
             }
@@ -115,7 +115,7 @@ namespace MindFusion.Charting
                         }
                         else
                         {
-                            this.calcClustXDataSize(this.chart.XLabels);
+                            this.calcClustXDataSize((ArrayList)this.chart.XLabels);
                         }
                         break;
                     }
@@ -127,7 +127,7 @@ namespace MindFusion.Charting
                         }
                         else
                         {
-                            this.calcXDataSize(this.chart.XLabels);
+                            this.calcXDataSize((ArrayList)this.chart.XLabels);
                         }
                         break;
                     }
@@ -201,7 +201,7 @@ namespace MindFusion.Charting
                         }
                         else
                         {
-                            this.calcClustYDataSize(this.chart.YLabels);
+                            this.calcClustYDataSize((ArrayList)this.chart.YLabels);
                         }
                         break;
                     }
@@ -213,7 +213,7 @@ namespace MindFusion.Charting
                         }
                         else
                         {
-                            this.calcYDataSize(this.chart.YLabels);
+                            this.calcYDataSize((ArrayList)this.chart.YLabels);
                         }
                         break;
                     }
@@ -283,12 +283,12 @@ namespace MindFusion.Charting
                 {
                     case AxisLabelType.ChartData:
                     {
-                        this.calculateY2DataSize(this.chart.Y2Data);
+                        this.calculateY2DataSize((ArrayList)this.chart.Y2Data);
                         break;
                     }
                     case AxisLabelType.CustomText:
                     {
-                        this.calculateY2DataSize(this.chart.Y2Labels);
+                        this.calculateY2DataSize((ArrayList)this.chart.Y2Labels);
                         break;
                     }
                     case AxisLabelType.AutoScale:
@@ -315,7 +315,7 @@ namespace MindFusion.Charting
             {
                 measSize = SizeF.Empty;
                 label = "";
-                if (sm == Summary.Avg)
+                if (sm == Summary.Average)
                 {
                     label = "Avg";
                 }

@@ -4,6 +4,7 @@ using System.Drawing;
 using System.Drawing.Imaging;
 using System.Drawing.Drawing2D;
 using MindFusion.Drawing;
+using ColorBlend = MindFusion.Drawing.ColorBlend;
 
 namespace MindFusion.Charting
 {

@@ -27,9 +27,9 @@ namespace MindFusion.Charting
         protected internal override void SortData()
         {
             if (chart.InnerLabels.Count > 0)
-                chart.savedInnerLabels = chart.InnerLabels.Clone() as ArrayList;
+                chart.savedInnerLabels = ((ArrayList)chart.InnerLabels).Clone() as ArrayList;
             if (chart.TopLabels.Count > 0)
-                chart.savedTopLabels = chart.TopLabels.Clone() as ArrayList;
+                chart.savedTopLabels = ((ArrayList)chart.TopLabels).Clone() as ArrayList;
 
             // Each series is sorted along its value axis: x values when the bars are horizontal, y
             // values otherwise. For example, with three series the loop runs SortBarData(0), (1)
@@ -55,7 +55,7 @@ namespace MindFusion.Charting
 			{
 				ArrayList _serieValues = (ArrayList)chart.Data[i];
 
-				if (chart.SortSeriesBy == SortSeriesBy.LowestDataItem)
+				if (chart.SortSeriesBy == SortSeriesBy.MaxValue)
 				{
 					// This sorts the series' own value list in place, so its items stay in
 					// ascending order afterwards, not only its key.

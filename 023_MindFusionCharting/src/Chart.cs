@@ -10,6 +10,7 @@ using MindFusion.Drawing;
 
 using SolidBrush = MindFusion.Drawing.SolidBrush;
 using LinearGradientBrush = MindFusion.Drawing.LinearGradientBrush;
+using ColorBlend = MindFusion.Drawing.ColorBlend;
 
 namespace MindFusion.Charting 
 {

@@ -237,14 +237,15 @@ namespace MindFusion.Charting
 				fit[i] = 0;
 			int charsFit = 0;
 			// The selected font must be restored, the HFONT deleted and the DC released before
-			// ChartGraphics is used again. If the call throws NullReferenceException, charsFit
-			// stays 0 and the caller returns "".
+			// ChartGraphics is used again. If the call throws NullReferenceException, or Gdi32
+			// can't be loaded, charsFit stays 0 and the caller returns "".
 			IntPtr dc = chart.ChartGraphics.GetHdc();
 			IntPtr hf = font.ToHfont();
-			IntPtr old = WinApi.SelectObject(dc, hf);
+			IntPtr old = IntPtr.Zero;
 			Size size = new Size(0, 0);
 			try
 			{
+			old = WinApi.SelectObject(dc, hf);
 			WinApi.GetTextExtentExPointI(
 				dc, 
 				theText, 
@@ -253,13 +254,16 @@ namespace MindFusion.Charting
 				ref charsFit, 
 				fit, 
 				ref size);
+			WinApi.SelectObject(dc, old);
+			WinApi.DeleteObject(hf);
 			}
 			catch (System.NullReferenceException)
 			{
-				// done for Mono
 			}
-			WinApi.SelectObject(dc, old);
-			WinApi.DeleteObject(hf);
+			catch (System.TypeLoadException)
+			{
+				// done for Mono: Gdi32 doesn't load there
+			}
 			chart.ChartGraphics.ReleaseHdc(dc);
 				
 			return charsFit;

@@ -94,7 +94,7 @@ namespace MindFusion.Charting
 		/// </summary>
 		internal void CalculateGridCoords()
 		{
-			if (chart.GridType == GridType.Rect)
+			if (chart.GridType == GridType.Chess)
 			{
 				FillxGridCoords(chart.GridWidth);
 				FillyGridCoords(chart.GridWidth);				

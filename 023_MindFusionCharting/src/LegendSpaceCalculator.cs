@@ -35,7 +35,7 @@ namespace MindFusion.Charting
 				// Bottom placement adds a fixed 10-unit gap on top of LegendOffset, which the
 				// other sides do not add.
 				dp.Y+=10.0f;
-				if(align == Alignment.Near)
+				if(align == Alignment.Begin)
 				{
 					// Near alignment at the bottom is inset 5 units from the left edge; at the top
 					// it starts exactly at the left edge.
@@ -62,7 +62,7 @@ namespace MindFusion.Charting
 				dp.X = chart.plotAreaWLabelsRect.Left - loadingCoeffX;
 				
 				dp.X-=chart.LegendOffset;
-				if(align == Alignment.Near)
+				if(align == Alignment.Begin)
 				{
 					dp.Y = (chart.plotAreaWLabelsRect.Top);
 				}
@@ -80,7 +80,7 @@ namespace MindFusion.Charting
 			{
 				dp.X = chart.plotAreaWLabelsRect.Right;
 				dp.X+=chart.LegendOffset;				
-				if(align == Alignment.Near)
+				if(align == Alignment.Begin)
 				{
 					dp.Y = (chart.plotAreaWLabelsRect.Top);
 				}
@@ -101,7 +101,7 @@ namespace MindFusion.Charting
 			{
 				dp.Y = chart.plotAreaWLabelsRect.Top - loadingCoeffY;
 				dp.Y-=chart.LegendOffset;
-				if(align == Alignment.Near)
+				if(align == Alignment.Begin)
 				{
 					dp.X =(chart.plotAreaWLabelsRect.X);
 				}

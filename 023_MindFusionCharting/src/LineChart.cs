@@ -258,7 +258,7 @@ namespace MindFusion.Charting
                     lineMeasurer.SortLinesBySum( );
                 }
             }
-            else if( SortSeriesBy == SortSeriesBy.Max )
+            else if( SortSeriesBy == SortSeriesBy.MaxValue )
             {
                 if( lines.Count > 0 )
                 {
@@ -862,7 +862,7 @@ namespace MindFusion.Charting
 			// When no format is set, it is detected once and stored, so later passes keep the same
 			// format. Number parsing goes through ToString and double.Parse, so a value that does
 			// not parse as a number throws here.
-			if( calcXDataFormat == DataFormat.Empty )
+			if( calcXDataFormat == DataFormat.Auto )
 			{
 				if( this.IsDateTime(xData) ) calcXDataFormat = DataFormat.DateTime;
 				else calcXDataFormat = DataFormat.Number ;
@@ -886,7 +886,7 @@ namespace MindFusion.Charting
 				}
 			}
 
-			if( calcYDataFormat == DataFormat.Empty )
+			if( calcYDataFormat == DataFormat.Auto )
 			{
 				if( this.IsDateTime(yData) ) calcYDataFormat = DataFormat.DateTime;
 				else calcYDataFormat = DataFormat.Number ;
@@ -908,7 +908,7 @@ namespace MindFusion.Charting
 				}
 			}
 
-			if( calcY2DataFormat == DataFormat.Empty )
+			if( calcY2DataFormat == DataFormat.Auto )
 			{
 				if( this.IsDateTime(y2Data) ) calcY2DataFormat = DataFormat.DateTime;
 				else calcY2DataFormat = DataFormat.Number ;

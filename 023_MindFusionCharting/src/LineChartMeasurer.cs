@@ -916,7 +916,7 @@ namespace MindFusion.Charting
 
 				foreach(Bubble ba in bubblesRow)
 				{
-					if(ba.Value > maximum && chart.SortSeriesBy == SortSeriesBy.Maximum)
+					if(ba.Value > maximum && chart.SortSeriesBy == SortSeriesBy.MaxValue)
 						maximum = ba.Value;
 					else if(chart.SortSeriesBy == SortSeriesBy.Sum)
 						maximum += ba.Value;
@@ -958,7 +958,7 @@ namespace MindFusion.Charting
 
 				foreach(Scatter scatter in scatterRow)
 				{
-					if(scatter.Value > maximum && chart.SortSeriesBy == SortSeriesBy.Maximum)
+					if(scatter.Value > maximum && chart.SortSeriesBy == SortSeriesBy.MaxValue)
 						maximum = scatter.Value;
 					else if(chart.SortSeriesBy == SortSeriesBy.Sum)
 						maximum += scatter.Value;
@@ -1070,7 +1070,7 @@ namespace MindFusion.Charting
 				count = chart.Coordinates.Count + chart.summaryValuesHolder.Count + chart.Coordinates2.Count;
 			}
 			// Bubbles override the count, so only primary series take depth.
-			if((chart.LineType & LineTypes.Bubbles) != 0)
+			if((chart.LineType & LineTypes.Bubble) != 0)
 			{
 				count = chart.Coordinates.Count;
 			}

@@ -205,7 +205,7 @@ namespace MindFusion.Charting
             {
                 for (int i = 0; i < numbers.Count; i++)
                 {
-                    if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawHorAreaShadow(numbers[i] as ArrayList, i, true, true);
                         if (changed)
@@ -213,7 +213,7 @@ namespace MindFusion.Charting
                             selectedLine = i;
                         }
                     }
-                    if ((settings.LineType & LineTypes.Line3DCharts) > 0)
+                    if ((settings.LineType & LineTypes.Line3D) > 0)
                     {
                         if (settings.Curve)
                         {
@@ -231,7 +231,7 @@ namespace MindFusion.Charting
                 }
                 for (int i = 0; i < numbers.Count; i++)
                 {
-                    if ((settings.LineType & LineTypes.Area) > 0 || (settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area) > 0 || (settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawHorArea(numbers[i] as ArrayList, i);
                         if (changed)
@@ -248,7 +248,7 @@ namespace MindFusion.Charting
                         }
                     }
 
-                    if ((settings.LineType & LineTypes.Point) > 0)
+                    if ((settings.LineType & LineTypes.Scatter) > 0)
                     {
                         currentSeriesScatterPoint = sPainter.DrawNegHorScatter(i);
                         if (currentSeriesScatterPoint != null)
@@ -259,7 +259,7 @@ namespace MindFusion.Charting
 
                     // The second shadow call, with its last flag false, is tested after the line
                     // and points of the same series.
-                    if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawHorAreaShadow(numbers[i] as ArrayList, i, true, false);
                         if (changed)
@@ -277,7 +277,7 @@ namespace MindFusion.Charting
                 {
                     if ((numbers[i] as ArrayList).Count > 0)
                     {
-                        if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                        if ((settings.LineType & LineTypes.Area3D) > 0)
                         {
                             changed = painter.DrawHorAreaShadow(numbers[i] as ArrayList, i, true, true);
                             if (changed)
@@ -285,7 +285,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.Line3DCharts) > 0)
+                        if ((settings.LineType & LineTypes.Line3D) > 0)
                         {
                             if (settings.Curve)
                             {
@@ -300,7 +300,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.AreaShadow) > 0 || (settings.LineType & LineTypes.Area) > 0)
+                        if ((settings.LineType & LineTypes.Area3D) > 0 || (settings.LineType & LineTypes.Area) > 0)
                         {
                             changed = painter.DrawHorArea(numbers[i] as ArrayList, i);
                             if (changed)
@@ -316,7 +316,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.Point) > 0)
+                        if ((settings.LineType & LineTypes.Scatter) > 0)
                         {
                             currentSeriesScatterPoint = sPainter.DrawNegHorScatter(i);
                             if (currentSeriesScatterPoint != null)
@@ -378,7 +378,7 @@ namespace MindFusion.Charting
             {
                 for (int i = 0; i < numbers.Count; i++)
                 {
-                    if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawHorAreaShadow(numbers[i] as ArrayList, i, false, true);
                         if (changed)
@@ -386,7 +386,7 @@ namespace MindFusion.Charting
                             selectedLine = i;
                         }
                     }
-                    if ((settings.LineType & LineTypes.Line3DCharts) > 0)
+                    if ((settings.LineType & LineTypes.Line3D) > 0)
                     {
                         if (settings.Curve)
                         {
@@ -405,7 +405,7 @@ namespace MindFusion.Charting
 
                 for (int i = 0; i < numbers.Count; i++)
                 {
-                    if ((settings.LineType & LineTypes.Area) > 0 || (settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area) > 0 || (settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawHorArea(numbers[i] as ArrayList, i);
                         if (changed)
@@ -422,7 +422,7 @@ namespace MindFusion.Charting
                         }
                     }
 
-                    if ((settings.LineType & LineTypes.Point) > 0)
+                    if ((settings.LineType & LineTypes.Scatter) > 0)
                     {
                         currentSeriesScatterPoint = sPainter.DrawPosHorScatter(i);
                         if (currentSeriesScatterPoint != null)
@@ -430,7 +430,7 @@ namespace MindFusion.Charting
                             selectedScatterPoint = currentSeriesScatterPoint;
                         }
                     }
-                    if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawHorAreaShadow(numbers[i] as ArrayList, i, false, false);
                         if (changed)
@@ -446,7 +446,7 @@ namespace MindFusion.Charting
                 {
                     if ((numbers[i] as ArrayList).Count > 0)
                     {
-                        if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                        if ((settings.LineType & LineTypes.Area3D) > 0)
                         {
                             changed = painter.DrawHorAreaShadow(numbers[i] as ArrayList, i, false, true);
                             if (changed)
@@ -454,7 +454,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.Line3DCharts) > 0)
+                        if ((settings.LineType & LineTypes.Line3D) > 0)
                         {
                             if (settings.Curve)
                             {
@@ -469,7 +469,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.AreaShadow) > 0 || (settings.LineType & LineTypes.Area) > 0)
+                        if ((settings.LineType & LineTypes.Area3D) > 0 || (settings.LineType & LineTypes.Area) > 0)
                         {
                             changed = painter.DrawHorArea(numbers[i] as ArrayList, i);
                             if (changed)
@@ -485,7 +485,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.Point) > 0)
+                        if ((settings.LineType & LineTypes.Scatter) > 0)
                         {
                             currentSeriesScatterPoint = sPainter.DrawPosHorScatter(i);
                             if (currentSeriesScatterPoint != null)
@@ -540,7 +540,7 @@ namespace MindFusion.Charting
             {
                 for (int i = 0; i < numbers.Count; i++)
                 {
-                    if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawVertAreaShadow(numbers[i] as ArrayList, i, true, true);
                         if (changed)
@@ -548,7 +548,7 @@ namespace MindFusion.Charting
                             selectedLine = i;
                         }
                     }
-                    if ((settings.LineType & LineTypes.Line3DCharts) > 0)
+                    if ((settings.LineType & LineTypes.Line3D) > 0)
                     {
                         if (settings.Curve)
                         {
@@ -566,7 +566,7 @@ namespace MindFusion.Charting
                 }
                 for (int i = 0; i < numbers.Count; i++)
                 {
-                    if ((settings.LineType & LineTypes.Area) > 0 || (settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area) > 0 || (settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawVertArea(numbers[i] as ArrayList, i);
                         if (changed)
@@ -583,7 +583,7 @@ namespace MindFusion.Charting
                         }
                     }
 
-                    if ((settings.LineType & LineTypes.Point) > 0)
+                    if ((settings.LineType & LineTypes.Scatter) > 0)
                     {
                         currentSeriesScatterPoint = sPainter.DrawNegVertScatter(i);
                         if (currentSeriesScatterPoint != null)
@@ -591,7 +591,7 @@ namespace MindFusion.Charting
                             selectedScatterPoint = currentSeriesScatterPoint;
                         }
                     }
-                    if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawVertAreaShadow(numbers[i] as ArrayList, i, true, false);
                         if (changed)
@@ -607,7 +607,7 @@ namespace MindFusion.Charting
                 {
                     if ((numbers[i] as ArrayList).Count > 0)
                     {
-                        if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                        if ((settings.LineType & LineTypes.Area3D) > 0)
                         {
                             changed = painter.DrawVertAreaShadow(numbers[i] as ArrayList, i, true, true);
                             if (changed)
@@ -615,7 +615,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.Line3DCharts) > 0)
+                        if ((settings.LineType & LineTypes.Line3D) > 0)
                         {
                             if (settings.Curve)
                             {
@@ -630,7 +630,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.AreaShadow) > 0 || (settings.LineType & LineTypes.Area) > 0)
+                        if ((settings.LineType & LineTypes.Area3D) > 0 || (settings.LineType & LineTypes.Area) > 0)
                         {
                             changed = painter.DrawVertArea(numbers[i] as ArrayList, i);
                             if (changed)
@@ -646,7 +646,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.Point) > 0)
+                        if ((settings.LineType & LineTypes.Scatter) > 0)
                         {
                             currentSeriesScatterPoint = sPainter.DrawNegVertScatter(i);
                             if (currentSeriesScatterPoint != null)
@@ -701,7 +701,7 @@ namespace MindFusion.Charting
             {
                 for (int i = 0; i < numbers.Count; i++)
                 {
-                    if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawVertAreaShadow(numbers[i] as ArrayList, i, false, true);
                         if (changed)
@@ -709,7 +709,7 @@ namespace MindFusion.Charting
                             selectedLine = i;
                         }
                     }
-                    if ((settings.LineType & LineTypes.Line3DCharts) > 0)
+                    if ((settings.LineType & LineTypes.Line3D) > 0)
                     {
                         if (settings.Curve)
                         {
@@ -727,7 +727,7 @@ namespace MindFusion.Charting
                 }
                 for (int i = 0; i < numbers.Count; i++)
                 {
-                    if ((settings.LineType & LineTypes.Area) > 0 || (settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area) > 0 || (settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawVertArea(numbers[i] as ArrayList, i);
                         if (changed)
@@ -744,7 +744,7 @@ namespace MindFusion.Charting
                         }
                     }
 
-                    if ((settings.LineType & LineTypes.Point) > 0)
+                    if ((settings.LineType & LineTypes.Scatter) > 0)
                     {
                         currentSeriesScatterPoint = sPainter.DrawPosVertScatter(i);
                         if (currentSeriesScatterPoint != null)
@@ -752,7 +752,7 @@ namespace MindFusion.Charting
                             selectedScatterPoint = currentSeriesScatterPoint;
                         }
                     }
-                    if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                    if ((settings.LineType & LineTypes.Area3D) > 0)
                     {
                         changed = painter.DrawVertAreaShadow(numbers[i] as ArrayList, i, false, false);
                         if (changed)
@@ -768,7 +768,7 @@ namespace MindFusion.Charting
                 {
                     if ((numbers[i] as ArrayList).Count > 0)
                     {
-                        if ((settings.LineType & LineTypes.AreaShadow) > 0)
+                        if ((settings.LineType & LineTypes.Area3D) > 0)
                         {
                             changed = painter.DrawVertAreaShadow(numbers[i] as ArrayList, i, false, true);
                             if (changed)
@@ -776,7 +776,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.Line3DCharts) > 0)
+                        if ((settings.LineType & LineTypes.Line3D) > 0)
                         {
                             if (settings.Curve)
                             {
@@ -791,7 +791,7 @@ namespace MindFusion.Charting
                                 selectedLine = i;
                             }
                         }
-                        if ((settings.LineType & LineTypes.AreaShadow) > 0 || (settings.LineType & LineTypes.Area) > 0)
+                        if ((settings.LineType & LineTypes.Area3D) > 0 || (settings.LineType & LineTypes.Area) > 0)
                         {
                             changed = painter.DrawVertArea(numbers[i] as ArrayList, i);
                             if (changed)
@@ -808,7 +808,7 @@ namespace MindFusion.Charting
                             }
                         }
 
-                        if ((settings.LineType & LineTypes.Point) > 0)
+                        if ((settings.LineType & LineTypes.Scatter) > 0)
                         {
                             currentSeriesScatterPoint = sPainter.DrawPosVertScatter(i);
                             if (currentSeriesScatterPoint != null)

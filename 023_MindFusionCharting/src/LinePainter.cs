@@ -60,9 +60,9 @@ namespace MindFusion.Charting
 
 			bool thereIs3D = false;
 			// Any of the three 3D flags turns on the depth axes drawn before and after the series.
-			if (((lineType & LineTypes.LINE3D)>0) ||
-				((lineType & LineTypes.AREA3D)>0) ||
-				((lineType & LineTypes.SCATTER3D)>0))
+			if (((lineType & LineTypes.Line3D)>0) ||
+				((lineType & LineTypes.Area3D)>0) ||
+				((lineType & LineTypes.Bubble3D)>0))
 				thereIs3D = true;
 
 			// The plot background is painted here only when all data is positive; in the other
@@ -104,9 +104,9 @@ namespace MindFusion.Charting
 
 				for (int lineNo = 0 ; lineNo < pointIndexes.Count; lineNo ++)
 				{
-					if ((lineType & LineTypes.AREA3D) > 0)
+					if ((lineType & LineTypes.Area3D) > 0)
 						DrawHorAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,false,true);
-					if ((chart.LineType & LineTypes.LINE3D) > 0)
+					if ((chart.LineType & LineTypes.Line3D) > 0)
 					{
 						if (curve)
 							DrawHorCurve3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
@@ -118,14 +118,14 @@ namespace MindFusion.Charting
 				for (int lineNo = 0 ; lineNo < pointIndexes.Count; lineNo ++)
 				{
 
-					if (((lineType & LineTypes.AREA3D) > 0) ||
-						((lineType & LineTypes.AREA2D) > 0))
+					if (((lineType & LineTypes.Area3D) > 0) ||
+						((lineType & LineTypes.Area) > 0))
 						DrawHorArea(pointIndexes[lineNo] as ArrayList, lineNo);
-					if ((chart.LineType & LineTypes.SIMPLELINE2D) > 0)
+					if ((chart.LineType & LineTypes.Line) > 0)
 						DrawHorLine(pointIndexes[lineNo] as ArrayList, lineNo);
-					if ((lineType & LineTypes.AREA3D)>0)
+					if ((lineType & LineTypes.Area3D)>0)
 						DrawHorAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,false,false);
-					if ((lineType & LineTypes.SCATTER2D)>0)
+					if ((lineType & LineTypes.Scatter)>0)
 						chart.scatterPainter.DrawPosHorScatter(lineNo);
 				}
 
@@ -150,9 +150,9 @@ namespace MindFusion.Charting
 					// still drawn so slot spacing stays visible.
 					if ((pointIndexes[lineNo] as ArrayList).Count > 0)
 					{
-						if ((lineType & LineTypes.AREA3D)>0)
+						if ((lineType & LineTypes.Area3D)>0)
 							DrawHorAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,false,true);
-						if ((chart.LineType & LineTypes.LINE3D)>0)
+						if ((chart.LineType & LineTypes.Line3D)>0)
 						{
 							if (curve)
 								DrawHorCurve3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
@@ -160,16 +160,16 @@ namespace MindFusion.Charting
 								DrawHorLine3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
 						}
 
-						if (((lineType & LineTypes.AREA3D) > 0) ||
-							((lineType & LineTypes.AREA2D) > 0))
+						if (((lineType & LineTypes.Area3D) > 0) ||
+							((lineType & LineTypes.Area) > 0))
 						{
 							DrawHorArea(pointIndexes[lineNo] as ArrayList, lineNo);
 						}
-						if ((chart.LineType & LineTypes.SIMPLELINE2D) > 0)
+						if ((chart.LineType & LineTypes.Line) > 0)
 						{
 							DrawHorLine(pointIndexes[lineNo] as ArrayList, lineNo);
 						}
-						if ((lineType & LineTypes.SCATTER2D) > 0)
+						if ((lineType & LineTypes.Scatter) > 0)
 						{
 							chart.scatterPainter.DrawPosHorScatter(lineNo);
 						}
@@ -193,9 +193,9 @@ namespace MindFusion.Charting
 			ArrayList tempPointIndexes;
 
 			bool thereIs3D = false;
-			if (((lineType & LineTypes.LINE3D)>0) ||
-				((lineType & LineTypes.AREA3D)>0) ||
-				((lineType & LineTypes.SCATTER3D)>0))
+			if (((lineType & LineTypes.Line3D)>0) ||
+				((lineType & LineTypes.Area3D)>0) ||
+				((lineType & LineTypes.Bubble3D)>0))
 				thereIs3D = true;
 
 			DrawPlotAreaBack();
@@ -227,9 +227,9 @@ namespace MindFusion.Charting
 
 				for (int lineNo = 0 ; lineNo < pointIndexes.Count; lineNo ++)
 				{
-					if ((lineType & LineTypes.AREA3D) > 0)
+					if ((lineType & LineTypes.Area3D) > 0)
 						DrawVertAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,true,true);
-					if ((lineType & LineTypes.LINE3D) > 0)
+					if ((lineType & LineTypes.Line3D) > 0)
 					{
 						if (curve)
 							DrawVertCurve3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
@@ -241,14 +241,14 @@ namespace MindFusion.Charting
 
 				for (int lineNo = 0 ; lineNo < pointIndexes.Count; lineNo ++)
 				{
-					if (((lineType & LineTypes.AREA2D)>0) ||
-						((lineType & LineTypes.AREA3D)>0))
+					if (((lineType & LineTypes.Area)>0) ||
+						((lineType & LineTypes.Area3D)>0))
 						DrawVertArea(pointIndexes[lineNo] as ArrayList, lineNo);
-					if ((chart.LineType & LineTypes.SIMPLELINE2D) > 0)
+					if ((chart.LineType & LineTypes.Line) > 0)
 						DrawVertLine(pointIndexes[lineNo] as ArrayList, lineNo);
-					if ((lineType & LineTypes.AREA3D)>0)
+					if ((lineType & LineTypes.Area3D)>0)
 						DrawVertAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,true,false);
-					if ((lineType & LineTypes.SCATTER2D)>0)
+					if ((lineType & LineTypes.Scatter)>0)
 						chart.scatterPainter.DrawNegVertScatter(lineNo);
 				}
 
@@ -267,9 +267,9 @@ namespace MindFusion.Charting
 
 					if ((pointIndexes[lineNo] as ArrayList).Count > 0)
 					{
-						if ((lineType & LineTypes.AREA3D)>0)
+						if ((lineType & LineTypes.Area3D)>0)
 							DrawVertAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,true,true);
-						if ((chart.LineType & LineTypes.LINE3D)>0)
+						if ((chart.LineType & LineTypes.Line3D)>0)
 						{
 							if (curve)
 								DrawVertCurve3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
@@ -277,16 +277,16 @@ namespace MindFusion.Charting
 								DrawVertLine3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
 						}
 
-						if (((lineType & LineTypes.AREA3D) > 0) ||
-							((lineType & LineTypes.AREA2D) > 0))
+						if (((lineType & LineTypes.Area3D) > 0) ||
+							((lineType & LineTypes.Area) > 0))
 						{
 							DrawVertArea(pointIndexes[lineNo] as ArrayList , lineNo);
 						}
-						if ((chart.LineType & LineTypes.SIMPLELINE2D) > 0)
+						if ((chart.LineType & LineTypes.Line) > 0)
 						{
 							DrawVertLine(pointIndexes[lineNo] as ArrayList , lineNo);
 						}
-						if ((lineType & LineTypes.SCATTER2D) > 0)
+						if ((lineType & LineTypes.Scatter) > 0)
 						{
 							chart.scatterPainter.DrawNegVertScatter(lineNo);
 						}
@@ -312,9 +312,9 @@ namespace MindFusion.Charting
 			ArrayList tempPointIndexes;
 
 			bool thereIs3D = false;
-			if (((lineType & LineTypes.LINE3D)>0) ||
-				((lineType & LineTypes.AREA3D)>0) ||
-				((lineType & LineTypes.SCATTER3D)>0))
+			if (((lineType & LineTypes.Line3D)>0) ||
+				((lineType & LineTypes.Area3D)>0) ||
+				((lineType & LineTypes.Bubble3D)>0))
 				thereIs3D = true;
 
 			DrawPlotAreaBack();
@@ -346,9 +346,9 @@ namespace MindFusion.Charting
 
 				for (int lineNo = 0 ; lineNo < pointIndexes.Count; lineNo ++)
 				{
-					if ((lineType & LineTypes.AREA3D) > 0)
+					if ((lineType & LineTypes.Area3D) > 0)
 						DrawHorAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,true,true);
-					if ((chart.LineType & LineTypes.LINE3D) > 0)
+					if ((chart.LineType & LineTypes.Line3D) > 0)
 					{
 						// Both branches draw straight ribbons, so curved 3D lines are not smoothed
 						// in the stacked negative horizontal case.
@@ -361,14 +361,14 @@ namespace MindFusion.Charting
 				}
 				for (int lineNo = 0 ; lineNo < pointIndexes.Count; lineNo ++)
 				{
-					if (((lineType & LineTypes.AREA2D)>0) ||
-						((lineType & LineTypes.AREA3D)>0))
+					if (((lineType & LineTypes.Area)>0) ||
+						((lineType & LineTypes.Area3D)>0))
 						DrawHorArea(pointIndexes[lineNo] as ArrayList, lineNo);
-					if ((chart.LineType & LineTypes.SIMPLELINE2D) > 0)
+					if ((chart.LineType & LineTypes.Line) > 0)
 						DrawHorLine(pointIndexes[lineNo] as ArrayList, lineNo);
-					if ((lineType & LineTypes.AREA3D)>0)
+					if ((lineType & LineTypes.Area3D)>0)
 						DrawHorAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,true,false);
-					if ((lineType & LineTypes.SCATTER2D)>0)
+					if ((lineType & LineTypes.Scatter)>0)
 						chart.scatterPainter.DrawNegHorScatter(lineNo);
 				}
 
@@ -387,9 +387,9 @@ namespace MindFusion.Charting
 
 					if ((pointIndexes[lineNo] as ArrayList).Count > 0)
 					{
-						if ((lineType & LineTypes.AREA3D)>0) 
+						if ((lineType & LineTypes.Area3D)>0) 
 							DrawHorAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,true,true);
-						if ((chart.LineType & LineTypes.LINE3D)>0)
+						if ((chart.LineType & LineTypes.Line3D)>0)
 						{
 							if (curve)
 								DrawHorCurve3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
@@ -397,16 +397,16 @@ namespace MindFusion.Charting
 								DrawHorLine3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
 						}
 
-						if (((lineType & LineTypes.AREA3D) > 0) ||
-							((lineType & LineTypes.AREA2D) > 0))
+						if (((lineType & LineTypes.Area3D) > 0) ||
+							((lineType & LineTypes.Area) > 0))
 						{
 							DrawHorArea(pointIndexes[lineNo] as ArrayList , lineNo);
 						}
-						if ((chart.LineType & LineTypes.SIMPLELINE2D) > 0)
+						if ((chart.LineType & LineTypes.Line) > 0)
 						{
 							DrawHorLine(pointIndexes[lineNo] as ArrayList, lineNo);
 						}
-						if ((lineType & LineTypes.SCATTER2D) > 0)
+						if ((lineType & LineTypes.Scatter) > 0)
 						{
 							chart.scatterPainter.DrawNegHorScatter(lineNo);
 						}
@@ -429,9 +429,9 @@ namespace MindFusion.Charting
 			ArrayList tempPointIndexes;
 
 			bool thereIs3D = false;
-			if (((lineType & LineTypes.LINE3D)>0) ||
-				((lineType & LineTypes.AREA3D)>0) ||
-				((lineType & LineTypes.SCATTER3D)>0))
+			if (((lineType & LineTypes.Line3D)>0) ||
+				((lineType & LineTypes.Area3D)>0) ||
+				((lineType & LineTypes.Bubble3D)>0))
 				thereIs3D = true;
 
 			if (xDataType==DataType.Positive)
@@ -466,9 +466,9 @@ namespace MindFusion.Charting
 
 				for (int lineNo = 0 ; lineNo < pointIndexes.Count; lineNo ++)
 				{
-					if ((lineType & LineTypes.AREA3D) > 0)
+					if ((lineType & LineTypes.Area3D) > 0)
 						DrawVertAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,false,true);
-					if ((chart.LineType & LineTypes.LINE3D) > 0)
+					if ((chart.LineType & LineTypes.Line3D) > 0)
 					{
 						if (curve)
 							DrawVertCurve3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
@@ -479,14 +479,14 @@ namespace MindFusion.Charting
 				}
 				for (int lineNo = 0 ; lineNo < pointIndexes.Count; lineNo ++)
 				{
-					if (((lineType & LineTypes.AREA2D)>0) ||
-						((lineType & LineTypes.AREA3D)>0))
+					if (((lineType & LineTypes.Area)>0) ||
+						((lineType & LineTypes.Area3D)>0))
 						DrawVertArea(pointIndexes[lineNo] as ArrayList, lineNo);
-					if ((chart.LineType & LineTypes.SIMPLELINE2D) > 0)
+					if ((chart.LineType & LineTypes.Line) > 0)
 						DrawVertLine(pointIndexes[lineNo] as ArrayList, lineNo);
-					if ((lineType & LineTypes.AREA3D)>0)
+					if ((lineType & LineTypes.Area3D)>0)
 						DrawVertAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,false,false);
-					if ((lineType & LineTypes.SCATTER2D)>0)
+					if ((lineType & LineTypes.Scatter)>0)
 						chart.scatterPainter.DrawPosVertScatter(lineNo);
 				}
 
@@ -505,9 +505,9 @@ namespace MindFusion.Charting
 
 					if ((pointIndexes[lineNo] as ArrayList).Count > 0)
 					{
-						if ((lineType & LineTypes.AREA3D)>0)
+						if ((lineType & LineTypes.Area3D)>0)
 							DrawVertAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,false,true);
-						if ((chart.LineType & LineTypes.LINE3D)>0)
+						if ((chart.LineType & LineTypes.Line3D)>0)
 						{
 							if (curve)
 								DrawVertCurve3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
@@ -515,17 +515,17 @@ namespace MindFusion.Charting
 								DrawVertLine3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
 						}
 
-						if (((lineType & LineTypes.AREA3D) > 0) ||
-							((lineType & LineTypes.AREA2D) > 0))
+						if (((lineType & LineTypes.Area3D) > 0) ||
+							((lineType & LineTypes.Area) > 0))
 						{
 							DrawVertArea(pointIndexes[lineNo] as ArrayList, lineNo);
 						}
-						if ((chart.LineType & LineTypes.SIMPLELINE2D) > 0)
+						if ((chart.LineType & LineTypes.Line) > 0)
 						{
 							DrawVertLine(pointIndexes[lineNo] as ArrayList, lineNo);
 						}
 
-						if ((lineType & LineTypes.SCATTER2D) > 0)
+						if ((lineType & LineTypes.Scatter) > 0)
 						{
 							chart.scatterPainter.DrawPosVertScatter(lineNo);
 						}
@@ -554,7 +554,7 @@ namespace MindFusion.Charting
 			
 			PointF[] coords = new PointF[indexes.Count];
 			int j = 0;
-			if ((((lineType & LineTypes.AREA3D) > 0) || ((lineType & LineTypes.LINE3D)>0)))
+			if ((((lineType & LineTypes.Area3D) > 0) || ((lineType & LineTypes.Line3D)>0)))
 			{
 				// The last series gets slot 0 (front) and the first series the deepest slot, so
 				// the first series is drawn furthest back; stacked charts keep every series at
@@ -608,7 +608,7 @@ namespace MindFusion.Charting
 			float b = (float)System.Math.Sin(2 * System.Math.PI / 8);
 			PointF [] coords = new PointF[indexes.Count];
 			int j = 0;
-			if ((((lineType &LineTypes.AREA3D) > 0) || ((lineType & LineTypes.LINE3D)>0)))
+			if ((((lineType &LineTypes.Area3D) > 0) || ((lineType & LineTypes.Line3D)>0)))
 			{
 				j = lines.Count - 1 - lineIndex;
 			}
@@ -663,7 +663,7 @@ namespace MindFusion.Charting
 			int j =0;
 			// Unlike the line, the area is only pushed back when the AREA3D flag is set, so a
 			// LINE3D-only chart keeps its 2D area at the front.
-			if ((((lineType & LineTypes.AREA3D)>0) && !chart.Stacked))
+			if ((((lineType & LineTypes.Area3D)>0) && !chart.Stacked))
 			{
 				j = lines.Count - 1 - lineIndex;
 			}
@@ -733,7 +733,7 @@ namespace MindFusion.Charting
 			}
 			float offsetAux = (depth3D + distBtwSeriesCalc)/2;
 			int j =0;
-			if ((((lineType & LineTypes.AREA3D)>0) && !chart.Stacked))
+			if ((((lineType & LineTypes.Area3D)>0) && !chart.Stacked))
 			{
 				j = lines.Count - 1 - lineIndex;
 			}
@@ -941,7 +941,7 @@ namespace MindFusion.Charting
 			MindFusion.Drawing.Pen pen = new MindFusion.Drawing.Pen(br);
 
             int j = 0;
-			if ((((lineType & LineTypes.AREA3D) > 0) && !chart.Stacked))
+			if ((((lineType & LineTypes.Area3D) > 0) && !chart.Stacked))
 			{
 				j = lines.Count - 1 - lineIndex;
 			}
@@ -1100,7 +1100,7 @@ namespace MindFusion.Charting
 			MindFusion.Drawing.Pen pen = new MindFusion.Drawing.Pen(br);
 
             int j = 0;
-			if ((((lineType & LineTypes.AREA3D) > 0) && !chart.Stacked))
+			if ((((lineType & LineTypes.Area3D) > 0) && !chart.Stacked))
 			{
 				j = lines.Count - 1 - lineIndex;
 			}

@@ -745,14 +745,14 @@ namespace MindFusion.Charting
 			float upNegativeLength = 0.0f, bottomNegativeLength = 0.0f;
 			float rightNegativeLength = 0.0f, leftNegativeLength = 0.0f;
 
-			if(( chart.LineType & LineType.Scatter) != 0)
+			if(( chart.LineType & LineTypes.Scatter) != 0)
 			{
 				RectangleF rectPlotAreaWLabelsRect = chart.plotAreaWLabelsRect;
 				int scattersSizeImageFactor = 0; // determines how many X-Stepsizes the Scatter is moved to the right
 				// sin(45°) ≈ 0.707, so a depth offset of 10 moves the marker 10 right and about
 				// 7.07 up.
 				float ysinus=(float)Math.Sin(Math.PI/4.0); //the trigonometric Sinus
-				if ( ((chart.LineType & LineType.Stacked) > 0) || ((chart.LineType & LineType.Stacked100) > 0) )
+				if ( ((chart.LineType & LineTypes.Stacked) > 0) || ((chart.LineType & LineTypes.Stacked100) > 0) )
 				{
 					if( !chart.Stacked)
 					{

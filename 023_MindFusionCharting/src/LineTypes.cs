@@ -44,6 +44,26 @@ namespace MindFusion.Charting
 		/// <summary>
 		/// Thee dimensional bubble chart. Point values are represented by spheres.
 		/// </summary>
-		Bubble3D = 0x40
+		Bubble3D = 0x40,
+
+		/// <summary>
+		/// Markers and bubbles are drawn with anti-aliasing.
+		/// </summary>
+		AntiAliasing = 0x80,
+
+		/// <summary>
+		/// Scatter markers of a series are not joined, so each series takes its own depth slot.
+		/// </summary>
+		Unconnected = 0x100,
+
+		/// <summary>
+		/// Series are stacked.
+		/// </summary>
+		Stacked = 0x200,
+
+		/// <summary>
+		/// Series are stacked to 100 percent.
+		/// </summary>
+		Stacked100 = 0x400
 	}
 }

@@ -408,7 +408,7 @@ namespace MindFusion.Charting
 		{
 			// Arches, lines and points are drawn in this order, so points land on top and their
 			// hit wins over a piece beneath them.
-			if((radarStyle & RadarStyle.Arches) > 0)
+			if((radarStyle & RadarStyle.Arcs) > 0)
 				drawArchsChart();
 			if((radarStyle & RadarStyle.Lines) > 0)
 				drawLinesChart();
@@ -471,7 +471,7 @@ namespace MindFusion.Charting
 			else format.LineAlignment = StringAlignment.Center;
 			ArrayList labels = new ArrayList(1); 
 
-			if(innerAxisLabelType == AxisLabelType.Value)
+			if(innerAxisLabelType == AxisLabelType.AutoScale)
 			{
 				// altAxesCountCalc inner rings split the value range into altAxesCountCalc + 1
 				// steps, giving altAxesCountCalc + 2 labels including both ends. For example, min
@@ -497,7 +497,7 @@ namespace MindFusion.Charting
 				new RectangleF(0, 0, 1, 1) );
 
 			//draw the label in the middle.
-			if( innerAxisLabelType == AxisLabelType.Value &&
+			if( innerAxisLabelType == AxisLabelType.AutoScale &&
 				labels.Count > 0 )
 			{
 				g.DrawString(labels[0].ToString(), LabelFont, lblBrush,
@@ -510,7 +510,7 @@ namespace MindFusion.Charting
 				PointF p = radarChartMeasurer.calcPointPosition(
 					i * segment, startAngle
 					);
-				if(innerAxisLabelType == AxisLabelType.Value && labels.Count > i )
+				if(innerAxisLabelType == AxisLabelType.AutoScale && labels.Count > i )
 					g.DrawString(labels[i].ToString(), LabelFont, lblBrush,
 						p, format);
 				else if(innerAxisLabels.Count > i)

@@ -28,7 +28,7 @@ namespace MindFusion.Charting
 			// nor Sum, the list stays empty and nothing moves.
 			ArrayList series = new ArrayList(chart.Data.Count);
 
-			if (chart.SortSeriesBy == SortSeriesBy.Max)
+			if (chart.SortSeriesBy == SortSeriesBy.MaxValue)
 			{
 				foreach (ArrayList innerSeries in chart.Data)
 				{
@@ -260,7 +260,7 @@ namespace MindFusion.Charting
 				}
 
 				string axisLabel = "";
-				if (chart.OuterAxisLabelType == AxisLabelType.AutoNumeric && isPolarstyle != false)
+				if (chart.OuterAxisLabelType == AxisLabelType.AutoScale && isPolarstyle != false)
 				{
 					// Degree labels appear only for the polar types. They are measured from the
 					// start angle, giving 0º, 60º, and so on for 6 spokes.

@@ -123,7 +123,7 @@ namespace MindFusion.Charting
 		{
 			string lastInnerAxisLabel = "";
 
-			if (chart.InnerAxisLabelType == AxisLabelType.Numeric)
+			if (chart.InnerAxisLabelType == AxisLabelType.AutoScale)
 			{
 				lastInnerAxisLabel = chart.formatNumber(chart.maxValueCalc, chart.InnerLabelFormat, chart.LabelSuffix, chart.LabelPrefix);
 			}

@@ -241,7 +241,7 @@ namespace MindFusion.Charting
 
 			// Separator or Unconnected lines count as unconnected. Only those give each series its
 			// own depth slot.
-			if ( ((this.lineType & LineTypes.Separator) > 0) ||
+			if ( ((this.lineType & LineTypes.Unconnected) > 0) ||
 				((this.lineType & LineTypes.Unconnected) > 0) )
 			{
 				connected = false;
@@ -297,7 +297,7 @@ namespace MindFusion.Charting
 
             ArrayList allScatters = new ArrayList();
 
-			if ( ((this.lineType & LineTypes.Separator) > 0) ||
+			if ( ((this.lineType & LineTypes.Unconnected) > 0) ||
 				((this.lineType & LineTypes.Unconnected) > 0) )
 			{
 				connected = false;
@@ -348,7 +348,7 @@ namespace MindFusion.Charting
 
             ArrayList allScatters = new ArrayList();
 
-			if ( ((this.lineType & LineTypes.Separator) > 0) ||
+			if ( ((this.lineType & LineTypes.Unconnected) > 0) ||
 				((this.lineType & LineTypes.Unconnected) > 0) )
 			{
 				connected = false;
@@ -398,7 +398,7 @@ namespace MindFusion.Charting
 
             ArrayList allScatters = new ArrayList();
 
-			if ( ((this.lineType & LineTypes.Separator) > 0) ||
+			if ( ((this.lineType & LineTypes.Unconnected) > 0) ||
 				((this.lineType & LineTypes.Unconnected) > 0) )
 			{
 				connected = false;

@@ -73,6 +73,28 @@ namespace MindFusion.Charting
 		}
 
         /// <summary>
+        /// Returns the outline of a rectangle whose corners are quarter circles of the given
+        /// radius; the radius shrinks to fit a rectangle smaller than two radii.
+        /// </summary>
+        public static System.Drawing.Drawing2D.GraphicsPath GetRoundRect(float x, float y, float width, float height, float radius)
+        {
+            float diameter = System.Math.Min(2 * radius, System.Math.Min(width, height));
+            System.Drawing.Drawing2D.GraphicsPath path = new System.Drawing.Drawing2D.GraphicsPath();
+            if (diameter <= 0)
+            {
+                path.AddRectangle(new RectangleF(x, y, width, height));
+                return path;
+            }
+
+            path.AddArc(x, y, diameter, diameter, 180, 90);
+            path.AddArc(x + width - diameter, y, diameter, diameter, 270, 90);
+            path.AddArc(x + width - diameter, y + height - diameter, diameter, diameter, 0, 90);
+            path.AddArc(x, y + height - diameter, diameter, diameter, 90, 90);
+            path.CloseFigure();
+            return path;
+        }
+
+        /// <summary>
         /// Returns a new brush of the same kind with every color at alpha 150, for example opaque
         /// red becomes (150, 255, 0, 0); a brush of any other kind is returned unchanged, not
         /// copied.

@@ -317,7 +317,7 @@ namespace MindFusion.Charting
                     if (columnIndex < xHeights.Length)
                     {
                         Summary curSummary = (Summary)chart.SummaryValues[summaryIndex];
-                        if (curSummary == Summary.Avarage)
+                        if (curSummary == Summary.Average)
                         {
                             bar.xLabel = "Avg";
                         }

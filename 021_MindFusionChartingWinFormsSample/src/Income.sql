@@ -1,0 +1,22 @@
+-- Builds Income.mdb, a SQLite database that the program's OleDb stand-in opens:
+--   sqlite3 Income.mdb < Income.sql
+-- Twelve years of gross income.
+CREATE TABLE Income
+(
+	id INTEGER PRIMARY KEY,
+	Year INTEGER NOT NULL,
+	GrossIncm DOUBLE NOT NULL
+);
+
+INSERT INTO Income VALUES (1, 1995, 182000);
+INSERT INTO Income VALUES (2, 1996, 205000);
+INSERT INTO Income VALUES (3, 1997, 231000);
+INSERT INTO Income VALUES (4, 1998, 219000);
+INSERT INTO Income VALUES (5, 1999, 254000);
+INSERT INTO Income VALUES (6, 2000, 290000);
+INSERT INTO Income VALUES (7, 2001, 268000);
+INSERT INTO Income VALUES (8, 2002, 247000);
+INSERT INTO Income VALUES (9, 2003, 276000);
+INSERT INTO Income VALUES (10, 2004, 312000);
+INSERT INTO Income VALUES (11, 2005, 345000);
+INSERT INTO Income VALUES (12, 2006, 371000);
