@@ -454,6 +454,40 @@ namespace MindFusion.Charting.WinForms
 			return bm;
 		}
 
+		private static bool? metafilesDrawBack;
+
+		/// <summary>
+		/// True where the runtime can draw a recorded Metafile back. Where it can't, the output
+		/// of Fit and Stretch and the printed page come from a Bitmap of the same rectangle.
+		/// </summary>
+		internal static bool MetafilesDrawBack
+		{
+			get
+			{
+				if (metafilesDrawBack == null)
+				{
+					Bitmap bm = new Bitmap(1, 1);
+					Graphics g = Graphics.FromImage(bm);
+					IntPtr hDC = g.GetHdc();
+					Metafile meta = new Metafile(hDC, new Rectangle(0, 0, 1, 1), MetafileFrameUnit.Pixel);
+					g.ReleaseHdc(hDC);
+					try
+					{
+						g.DrawImage(meta, new Rectangle(0, 0, 1, 1), new Rectangle(0, 0, 1, 1), GraphicsUnit.Pixel);
+						metafilesDrawBack = true;
+					}
+					catch (NotImplementedException)
+					{
+						metafilesDrawBack = false;
+					}
+					meta.Dispose();
+					g.Dispose();
+					bm.Dispose();
+				}
+				return metafilesDrawBack.Value;
+			}
+		}
+
 		public Metafile CreateMetafile()
 		{
 			// The screen graphics provide the reference device context for the metafile. The HDC
@@ -638,7 +672,7 @@ namespace MindFusion.Charting.WinForms
 
             metaRect = CalcRect();
 
-            if (resizeType == ResizeType.Fit || resizeType == ResizeType.Stretch)
+            if ((resizeType == ResizeType.Fit || resizeType == ResizeType.Stretch) && MetafilesDrawBack)
             {
                 IntPtr hDC = g.GetHdc();
                 // The HDC is held only while the metafile is being created and must be released
@@ -669,7 +703,7 @@ namespace MindFusion.Charting.WinForms
 
             metaRect = new Rectangle(0, 0, (int)size.Width, (int)size.Height);
 
-            if (resizeType == ResizeType.Fit || resizeType == ResizeType.Stretch)
+            if ((resizeType == ResizeType.Fit || resizeType == ResizeType.Stretch) && MetafilesDrawBack)
             {
                 IntPtr hDC = g.GetHdc();
                 output = new Metafile(hDC, metaRect, MetafileFrameUnit.Pixel);
@@ -2498,7 +2532,7 @@ namespace MindFusion.Charting.WinForms
 
             metaRect = new Rectangle(0, 0, (int)size.Width, (int)size.Height);
 
-            if (resizeType == ResizeType.Fit || resizeType == ResizeType.Stretch)
+            if ((resizeType == ResizeType.Fit || resizeType == ResizeType.Stretch) && MetafilesDrawBack)
             {
                 IntPtr hDC = g0.GetHdc();
                 output = new Metafile(hDC, metaRect, MetafileFrameUnit.Pixel);

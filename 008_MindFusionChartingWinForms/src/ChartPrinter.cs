@@ -80,7 +80,7 @@ namespace MindFusion.Charting.WinForms
 		{
 			base.OnPrintPage(e);
 
-			Metafile metafile = chart.CreateMetafile();
+			Image metafile = Chart.MetafilesDrawBack ? (Image)chart.CreateMetafile() : chart.CreateBitmap();
 			// A zero height would cause a division by zero in the ratio below, so an empty
 			// metafile prints a blank page.
 			if(metafile.Height > 0)

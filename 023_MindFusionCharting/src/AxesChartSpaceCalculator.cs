@@ -108,8 +108,9 @@ namespace MindFusion.Charting
 			applyPlotAreaMargins();
 			labelledPlotArea = chart.plotAreaWLabelsRect;
 
-			// The legend is placed beside the labelled plot area; the area it shares with the plot
-			// only counts for the chart size, so the subclasses do not measure against it.
+			// The legend is placed beside the labelled plot area. Their union only sets the chart
+			// size; plotAreaWLabelsRect is set back to the labelled plot area below, since the
+			// subclasses measure the spilling series labels against it.
 			RectangleF area = labelledPlotArea;
 			if (hasLegend())
 			{
@@ -170,19 +171,16 @@ namespace MindFusion.Charting
 		}
 
 		/// <summary>
-		/// Adds the custom grid labels. They are placed by the grid lines, so these are worked
-		/// out here relative to the plot area and cleared again; Draw computes the final ones.
+		/// Adds the grid labels, which only a custom grid draws. They are placed by the grid
+		/// lines, so these are worked out here relative to the plot area and cleared again; Draw
+		/// computes the final ones.
 		/// </summary>
 		private void addGridLabelsSpace()
 		{
-			if (chart.XGridLabels.Count == 0 && chart.YGridLabels.Count == 0 && chart.Y2GridLabels.Count == 0)
+			if (chart.GridType != GridType.Custom)
 				return;
 
-			if (chart.GridType == GridType.Custom)
-				chart.gridCalculator.calculateCustomGridCoords();
-			else if (chart.GridType != GridType.None)
-				chart.gridCalculator.CalculateGridCoords();
-
+			chart.gridCalculator.calculateCustomGridCoords();
 			chart.gridSpaceCalculator.calculateGridLabelsSpace();
 
 			chart.xGridCoords.Clear();
