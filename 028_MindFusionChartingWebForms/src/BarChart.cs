@@ -8,6 +8,7 @@ using System.Web.UI.Design;
 using System.Web.UI;
 using MindFusion.Charting;
 using MindFusion.Charting.Design;
+using SolidBrush = MindFusion.Drawing.SolidBrush;
 
 namespace MindFusion.Charting.WebForms
 {
@@ -57,12 +58,12 @@ namespace MindFusion.Charting.WebForms
 				bchart.Depth3D = 20;
 				bchart.Offset = 20;
 
-				bchart.XAxisSettings.LabelType = AxisLabelType.Custom;
-				bchart.XAxisSettings.DefaultAxisLabelType = AxisLabelType.Custom;
+				bchart.XAxisSettings.LabelType = AxisLabelType.CustomText;
+				bchart.XAxisSettings.DefaultAxisLabelType = AxisLabelType.CustomText;
 				bchart.XAxisSettings.RotationAngle = 0;
 				bchart.YAxisSettings.DrawZero = true;
 				bchart.YAxisSettings.DefaultDrawZero = true;
-				bchart.YAxisSettings.LabelType = AxisLabelType.FixedPoint;
+				bchart.YAxisSettings.LabelType = AxisLabelType.AutoScale;
 
 				// One series of four values paired with four custom X labels, so the control shows
 				// a filled chart when first dropped on a page.

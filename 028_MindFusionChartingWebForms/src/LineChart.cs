@@ -57,10 +57,10 @@ namespace MindFusion.Charting.WebForms
 				// The X axis shows series labels by default and the Y axis custom labels; the
 				// Default* settings are set alongside so that resetting the axes keeps the same
 				// look.
-				lchart.XAxisSettings.LabelType = AxisLabelType.Series;
-				lchart.XAxisSettings.DefaultAxisLabelType = AxisLabelType.Series;
+				lchart.XAxisSettings.LabelType = AxisLabelType.ChartData;
+				lchart.XAxisSettings.DefaultAxisLabelType = AxisLabelType.ChartData;
 				lchart.XAxisSettings.RotationAngle = 0;
-				lchart.YAxisSettings.LabelType = AxisLabelType.Custom;
+				lchart.YAxisSettings.LabelType = AxisLabelType.CustomText;
 				lchart.YAxisSettings.DrawZero = true;
 				lchart.YAxisSettings.DefaultDrawZero = true;
 
@@ -70,7 +70,7 @@ namespace MindFusion.Charting.WebForms
 				lchart.YData.Add(new ArrayList(new double[] { 45, 64.0, 18.2, 33.03 }));
 				lchart.YLabels.Add(new ArrayList(new String[] { "March", "April", "May", "June" }));
 				lchart.ShapePens.Add(new MindFusion.Drawing.Pen(Color.FromArgb(12, 176, 12), 2));
-				lchart.Shapes.Add(Shape.Rectangle);
+				lchart.Shapes.Add(Shape.Square);
 			}
 			else
 			{

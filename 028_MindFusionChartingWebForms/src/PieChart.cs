@@ -62,8 +62,8 @@ namespace MindFusion.Charting.WebForms
 				// The sample chart shows the numbers inside the slices and draws no outer labels.
 				// The OuterLabels set below are stored but not drawn until OuterLabelType is
 				// changed.
-				pchart.OuterLabelType = LabelType.None;
-				pchart.InnerLabelType = LabelType.Value;
+				pchart.OuterLabelType = LabelType.Empty;
+				pchart.InnerLabelType = LabelType.Data;
 
 				// The sample chart has five values, five outer labels and five brushes, so each
 				// slice gets its own colour when MultiColored is on. If you change the number of

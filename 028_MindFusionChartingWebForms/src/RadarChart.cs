@@ -74,7 +74,7 @@ namespace MindFusion.Charting.WebForms
                 // changed.
                 rchart.OuterAxisLabelType = MindFusion.Charting.AxisLabelType.CustomText;
                 rchart.OuterLabelFormat = MindFusion.Charting.NumberFormat.Fixed_point;
-                rchart.InnerAxisLabelType = MindFusion.Charting.AxisLabelType.Literal;
+                rchart.InnerAxisLabelType = MindFusion.Charting.AxisLabelType.AutoScale;
                 // With MinValue 0, MaxValue 100 and Span 20, the inner axis scale has ticks at 0,
                 // 20, 40, 60, 80 and 100, which is six ticks. Every sample value (22.18 to 90.0)
                 // falls inside this range.
