@@ -45,7 +45,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.BubbleTest
 								   }));
 
 			lineChart1.XAxisSettings.DataFormat = MindFusion.Charting.DataFormat.DateTime;
-			lineChart1.XAxisSettings.DateTimeFormat = MindFusion.Charting.DateTimeFormat.Custom;
+			lineChart1.XAxisSettings.DateTimeFormat = MindFusion.Charting.DateTimeFormat.CustomDateTime;
 
 			lineChart1.XAxisSettings.RotationAngle = 30;
 		
@@ -95,19 +95,15 @@ namespace MindFusion.Charting.WinForms.Samples.CS.BubbleTest
 			this.lineChart1.GridWidth = 27.5F;
 			this.lineChart1.LabelAlignment = System.Drawing.StringAlignment.Far;
 			this.lineChart1.Labels = new MindFusion.Charting.LabelsCollection("label1,label2,label3,label4");
-			this.lineChart1.LabelType = MindFusion.Charting.LabelType.Y;
+			this.lineChart1.LabelType = MindFusion.Charting.LabelType.Data;
 			this.lineChart1.LegendAlignment = MindFusion.Charting.Alignment.Center;
 			this.lineChart1.LegendColumns = 4;
 			this.lineChart1.LegendLabels = new MindFusion.Charting.StringCollection("12,87,36,9");
 			this.lineChart1.LegendPen = new MindFusion.Drawing.Pen("0/#FFC0C0C0/0/0/0//0/0/10/");
-			this.lineChart1.LegendPosition = MindFusion.Charting.Position.LeftTop;
+			this.lineChart1.LegendPosition = MindFusion.Charting.Position.Top;
 			this.lineChart1.LegendWidth = 300F;
-			this.lineChart1.LineType = ((MindFusion.Charting.LineTypes)(((((((MindFusion.Charting.LineTypes.Off | MindFusion.Charting.LineTypes.StepPlot) 
-				| MindFusion.Charting.LineTypes.ImpulsePlot) 
-				| MindFusion.Charting.LineTypes.LinePlot) 
-				| MindFusion.Charting.LineTypes.Func1Plot) 
-				| MindFusion.Charting.LineTypes.Func2Plot) 
-				| MindFusion.Charting.LineTypes.BubblePlot)));
+			this.lineChart1.LineType = ((MindFusion.Charting.LineTypes)((MindFusion.Charting.LineTypes.Line 
+				| MindFusion.Charting.LineTypes.Bubble)));
 			this.lineChart1.Location = new System.Drawing.Point(0, 0);
 			this.lineChart1.Name = "lineChart1";
 			this.lineChart1.PlotAreaMargins = new MindFusion.Charting.Margins("-1,-1,-1,-1");
@@ -117,17 +113,17 @@ namespace MindFusion.Charting.WinForms.Samples.CS.BubbleTest
 			this.lineChart1.SubTitleOffset = 5F;
 			this.lineChart1.TabIndex = 0;
 			this.lineChart1.TitleOffset = 5F;
-			this.lineChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.MinMax;
+			this.lineChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this.lineChart1.XAxisSettings.MaxValue = 110;
 			this.lineChart1.XAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this.lineChart1.XAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this.lineChart1.XData = new MindFusion.Charting.SeriesCollection("100,20,80.5,53.33");
-			this.lineChart1.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Div;
+			this.lineChart1.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this.lineChart1.Y2AxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this.lineChart1.Y2AxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this.lineChart1.Y2Data = new MindFusion.Charting.SeriesCollection("12,87,36,9");
 			this.lineChart1.YAxisSettings.DivMarkerLength = 5F;
-			this.lineChart1.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Div;
+			this.lineChart1.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this.lineChart1.YAxisSettings.MaxValue = 70;
 			this.lineChart1.YAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this.lineChart1.YAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);

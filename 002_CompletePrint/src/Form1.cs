@@ -82,7 +82,7 @@ namespace CompletePrint
 			this.lineChart1.AltGridBrush = new MindFusion.Drawing.SolidBrush("#FFF5F5F5");
 			this.lineChart1.ChartPens = new MindFusion.Drawing.PenCollection("n:0/#FF0CB00C/3/0/0//0/0/10/");
 			this.lineChart1.GridBrush = new MindFusion.Drawing.SolidBrush("#FFD3D3D3");
-			this.lineChart1.GridType = MindFusion.Charting.GridType.Both;
+			this.lineChart1.GridType = MindFusion.Charting.GridType.Crossed;
 			this.lineChart1.Location = new System.Drawing.Point(48, 88);
 			this.lineChart1.Name = "lineChart1";
 			this.lineChart1.ShapePens = new MindFusion.Drawing.PenCollection("n:0/#FF0CB00C/2/0/0//0/0/10/");
@@ -92,7 +92,7 @@ namespace CompletePrint
 			this.lineChart1.XAxisSettings.DivMarkerAlignment = System.Drawing.StringAlignment.Center;
 			this.lineChart1.XAxisSettings.DivMarkerLength = 5F;
 			this.lineChart1.XAxisSettings.LabelFont = new System.Drawing.Font("Verdana", 10F);
-			this.lineChart1.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Float;
+			this.lineChart1.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.General;
 			this.lineChart1.XAxisSettings.TitleLabel = "Count of Customers";
 			this.lineChart1.XAxisSettings.TitleLabelFont = new System.Drawing.Font("Verdana", 10F);
 			this.lineChart1.XData = ((System.Collections.IList)(new MindFusion.Charting.SeriesCollection("100,23,45,67")));
@@ -103,7 +103,7 @@ namespace CompletePrint
 			this.lineChart1.YAxisSettings.TitleLabel = "Total Sales";
 			this.lineChart1.YAxisSettings.TitleLabelFont = new System.Drawing.Font("Verdana", 11F);
 			this.lineChart1.YAxisSettings.TitleLabelOffset = 15F;
-			this.lineChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.Horizontal;
+			this.lineChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.InRow;
 			this.lineChart1.YData = ((System.Collections.IList)(new MindFusion.Charting.SeriesCollection("45,64,18.2,33.03")));
 			// 
 			// startDateTimePicker
@@ -306,7 +306,9 @@ namespace CompletePrint
             // skipped and the chart starts at the top margin.
             if (recordsPrinted == names.Count)
             {
-                Metafile mf = lineChart1.CreateMetafile();
+                // Mono records a Metafile but draws it back blank: there the same picture comes
+                // from a Bitmap.
+                Image mf = MindFusion.Charting.WinForms.Chart.MetafilesDrawBack ? (Image)lineChart1.CreateMetafile() : lineChart1.CreateBitmap();
                 if (mf.Height + y < ev.MarginBounds.Bottom)
                 {
                     ev.Graphics.DrawImage(mf, x + 5, y);

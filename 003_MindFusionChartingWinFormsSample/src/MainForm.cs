@@ -59,9 +59,9 @@ namespace MindFusion.Charting.WinForms.Samples.CS.AverageDailyTraffic
             this.barChart1.Dock = System.Windows.Forms.DockStyle.Fill;
             this.barChart1.GridOutlinePen = new MindFusion.Drawing.Pen("0/#FFCCCCCC/1/0/0//0/0/10/");
             this.barChart1.GridPen = new MindFusion.Drawing.Pen("0/#FFFFFFFF/1/0/0//0/0/10/");
-            this.barChart1.GridType = MindFusion.Charting.GridType.HorizontalVertical3D;
+            this.barChart1.GridType = MindFusion.Charting.GridType.Crossed;
             this.barChart1.InnerLabelAlignment = System.Drawing.StringAlignment.Near;
-            this.barChart1.InnerLabelType = MindFusion.Charting.LabelType.Value;
+            this.barChart1.InnerLabelType = MindFusion.Charting.LabelType.Data;
             this.barChart1.LabelBrush = ((MindFusion.Drawing.Brush)(new MindFusion.Drawing.SolidBrush("#FF808080")));
             this.barChart1.LabelFont = new System.Drawing.Font("Arial", 9F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((byte)(204)));
             this.barChart1.LegendBrush = ((MindFusion.Drawing.Brush)(new MindFusion.Drawing.SolidBrush("#FFFFFFFF")));
@@ -69,7 +69,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.AverageDailyTraffic
             this.barChart1.LegendPosition = MindFusion.Charting.Position.Left;
             this.barChart1.Location = new System.Drawing.Point(0, 0);
             this.barChart1.Name = "barChart1";
-            this.barChart1.ResizeType = MindFusion.Charting.WinForms.ResizeType.Transform;
+            this.barChart1.ResizeType = MindFusion.Charting.WinForms.ResizeType.Stretch;
             this.barChart1.Size = new System.Drawing.Size(600, 472);
             this.barChart1.TabIndex = 0;
             this.barChart1.TitleBrush = ((MindFusion.Drawing.Brush)(new MindFusion.Drawing.SolidBrush("#FF778899")));
@@ -83,7 +83,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.AverageDailyTraffic
             this.barChart1.XAxisSettings.TitleLabelFont = new System.Drawing.Font("Arial", 9.75F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
             this.barChart1.XLabels = new MindFusion.Charting.LabelsCollection("1997,1998,1999,2000,2001,2002,2003,2004,2005,current");
             this.barChart1.YAxisSettings.AxisDelta = 20000;
-            this.barChart1.YAxisSettings.DataFormat = MindFusion.Charting.DataFormat.Currency;
+            this.barChart1.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Currency;
             this.barChart1.YAxisSettings.DrawZero = true;
             this.barChart1.YAxisSettings.LabelBrush = ((MindFusion.Drawing.Brush)(new MindFusion.Drawing.SolidBrush("#FF808080")));
             this.barChart1.YAxisSettings.LabelFont = new System.Drawing.Font("Arial", 9F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
@@ -92,7 +92,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.AverageDailyTraffic
             this.barChart1.YAxisSettings.TitleLabelBrush = ((MindFusion.Drawing.Brush)(new MindFusion.Drawing.SolidBrush("#FF808080")));
             this.barChart1.YAxisSettings.TitleLabelFont = new System.Drawing.Font("Arial", 9.75F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
             this.barChart1.YAxisSettings.TitleLabelOffset = 15F;
-            this.barChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.Horizontal;
+            this.barChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.InRow;
             // 
             // MainForm
             // 

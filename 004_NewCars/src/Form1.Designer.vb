@@ -39,7 +39,7 @@ Inherits System.Windows.Forms.Form
             "/")
     Me.LineChart1.Curve = True
     Me.LineChart1.DistBtwSeries = 0
-    Me.LineChart1.GridType = MindFusion.Charting.GridType.Both
+    Me.LineChart1.GridType = MindFusion.Charting.GridType.Custom
     Me.LineChart1.HorGridBrushes = New MindFusion.Drawing.BrushCollection("")
     Me.LineChart1.HorGridPens = New MindFusion.Drawing.PenCollection("n:2/#FFF08080/3/0/0//0/0/10/,n:2/#FF228B22/3/0/0//0/0/10/,n:2/#FFFFFF00/3/0/0//0/0/10" & _
             "/")
@@ -48,20 +48,20 @@ Inherits System.Windows.Forms.Form
     Me.LineChart1.LegendBackgroundBrush = CType(New MindFusion.Drawing.PathGradientBrush("#FFF5FFFA;#FFF5F5F5;0;0;0;0;"), MindFusion.Drawing.Brush)
     Me.LineChart1.LegendFont = New System.Drawing.Font("Verdana", 11.0!)
     Me.LineChart1.LegendLabels = New MindFusion.Charting.StringCollection("January,February,March")
-    Me.LineChart1.LineType = MindFusion.Charting.LineTypes.Vertex
+    Me.LineChart1.LineType = MindFusion.Charting.LineTypes.Line Or MindFusion.Charting.LineTypes.Scatter
     Me.LineChart1.Location = New System.Drawing.Point(0, 0)
     Me.LineChart1.Name = "LineChart1"
     Me.LineChart1.Offset = 20
     Me.LineChart1.ShapePens = New MindFusion.Drawing.PenCollection("n:0/#FF0CB00C/2/0/0//0/0/10/")
     Me.LineChart1.Shapes = New MindFusion.Charting.ShapeCollection("Rhombus")
     Me.LineChart1.Size = New System.Drawing.Size(520, 424)
-    Me.LineChart1.SortSeriesBy = MindFusion.Charting.SortSeriesBy.None
+    Me.LineChart1.SortSeriesBy = MindFusion.Charting.SortSeriesBy.Nothing
     Me.LineChart1.TabIndex = 0
     Me.LineChart1.TitleFont = New System.Drawing.Font("Verdana", 15.75!, System.Drawing.FontStyle.Bold)
     Me.LineChart1.TitleText = "Car Sales for ""Perfectto"" Dealers"
     Me.LineChart1.XAxisSettings.AxisLength = 450
     Me.LineChart1.XAxisSettings.LabelFont = New System.Drawing.Font("Times New Roman", 12.0!)
-    Me.LineChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Managed
+    Me.LineChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.CustomText
     Me.LineChart1.XAxisSettings.MaxValue = 10
     Me.LineChart1.XAxisSettings.MinValue = 0
     Me.LineChart1.XAxisSettings.RotationAngle = 30

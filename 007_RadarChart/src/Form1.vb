@@ -76,7 +76,7 @@ Partial Public Class Form1
                     New MindFusion.Drawing.Pen(Color.FromArgb(76, 128, 246), 2))
                 RadarChart1.ChartBrushes.Add(New MindFusion.Drawing.SolidBrush(Color.FromArgb(143, 177, 253)))
 
-                RadarChart1.RadarStyle = MindFusion.Charting.RadarStyle.Area
+                RadarChart1.RadarStyle = MindFusion.Charting.RadarStyle.Lines
             Case 1 ' Arcs
                 RadarChart1.ChartPens.Clear()
                 RadarChart1.ChartBrushes.Clear()
@@ -93,7 +93,7 @@ Partial Public Class Form1
 
                 RadarChart1.ChartPens.Add( _
                     New MindFusion.Drawing.Pen(Color.FromArgb(76, 128, 246), 2))
-                RadarChart1.RadarStyle = MindFusion.Charting.RadarStyle.Area
+                RadarChart1.RadarStyle = MindFusion.Charting.RadarStyle.Lines
             Case Else ' Points
                 RadarChart1.ChartPens.Clear()
                 RadarChart1.ChartBrushes.Clear()
@@ -108,7 +108,7 @@ Partial Public Class Form1
                 RadarChart1.Shapes.Add(MindFusion.Charting.Shape.Circle)
                 RadarChart1.ShapeSizes.Add(15.0)
 
-                RadarChart1.RadarStyle = MindFusion.Charting.RadarStyle.Point
+                RadarChart1.RadarStyle = MindFusion.Charting.RadarStyle.Points
         End Select
 
         RadarChart1.UpdateChart()

@@ -307,6 +307,26 @@ namespace MindFusion.Charting.WinForms
 #endregion
 
 		/// <summary>
+		/// CreateGraphics makes the handle before the chart has a parent window. Mono leaves such
+		/// a handle under a hidden window when the chart is hidden as its parent is shown, so it is
+		/// made again, inside the parent, when the chart is shown.
+		/// </summary>
+		protected override void SetVisibleCore(bool value)
+		{
+			if (value && handleWithoutParent && Parent != null && Parent.IsHandleCreated)
+				RecreateHandle();
+			base.SetVisibleCore(value);
+		}
+
+		protected override void OnHandleCreated(EventArgs e)
+		{
+			handleWithoutParent = Parent == null || !Parent.IsHandleCreated;
+			base.OnHandleCreated(e);
+		}
+
+		private bool handleWithoutParent;
+
+		/// <summary>
 		/// Renders theChart into output, the cached image that OnPaint scales or offsets. The
 		/// caller must have created output at metaRect size beforehand.
 		/// </summary>
@@ -457,24 +477,28 @@ namespace MindFusion.Charting.WinForms
 		private static bool? metafilesDrawBack;
 
 		/// <summary>
-		/// True where the runtime can draw a recorded Metafile back. Where it can't, the output
-		/// of Fit and Stretch and the printed page come from a Bitmap of the same rectangle.
+		/// True where the runtime draws a recorded Metafile back. Where it doesn't, the output of
+		/// Fit and Stretch and the printed page come from a Bitmap of the same rectangle.
 		/// </summary>
-		internal static bool MetafilesDrawBack
+		public static bool MetafilesDrawBack
 		{
 			get
 			{
 				if (metafilesDrawBack == null)
 				{
-					Bitmap bm = new Bitmap(1, 1);
+					Bitmap bm = new Bitmap(4, 4);
 					Graphics g = Graphics.FromImage(bm);
 					IntPtr hDC = g.GetHdc();
-					Metafile meta = new Metafile(hDC, new Rectangle(0, 0, 1, 1), MetafileFrameUnit.Pixel);
+					Metafile meta = new Metafile(hDC, new Rectangle(0, 0, 4, 4), MetafileFrameUnit.Pixel);
 					g.ReleaseHdc(hDC);
+					Graphics recorder = Graphics.FromImage(meta);
+					recorder.FillRectangle(Brushes.Black, 0, 0, 4, 4);
+					recorder.Dispose();
 					try
 					{
-						g.DrawImage(meta, new Rectangle(0, 0, 1, 1), new Rectangle(0, 0, 1, 1), GraphicsUnit.Pixel);
-						metafilesDrawBack = true;
+						g.DrawImage(meta, new Rectangle(0, 0, 4, 4), new Rectangle(0, 0, 4, 4), GraphicsUnit.Pixel);
+						g.Flush();
+						metafilesDrawBack = bm.GetPixel(1, 1).A != 0;
 					}
 					catch (NotImplementedException)
 					{

@@ -45,19 +45,19 @@ namespace MindFusion.Charting.WinForms.Samples.CS.WeeklyTime
             this.pieChart2.BackgroundBrush = new MindFusion.Drawing.PathGradientBrush("#FFFFFFFF;#FFF0F8FF;0;0;0;0;");
             this.pieChart2.ChartBrushes = new MindFusion.Drawing.BrushCollection("p:#FFFFFFFF;#FF987EE4;0;0;0;0;,p:#FFFFFFFF;#FFFF7DBE;0;0;0;0;,p:#FFFFFFFF;#FFFFFF0" +
                     "0;0;0;0;0;,p:#FFFFFFFF;#FFF5A0EF;0;0;0;0;,p:#FFFFFFFF;#FFB1D88B;0;0;0;0;,p:#FFFFF" +
-                    "FFFF;#FFFFB062;0;0;0;0;");
+                    "FFF;#FFFFB062;0;0;0;0;");
             this.pieChart2.ChartMargins = new MindFusion.Charting.Margins("10,10,10,10");
             this.pieChart2.Data = new MindFusion.Charting.DoubleCollection("10,5,17,50,15,15");
             this.pieChart2.Dock = System.Windows.Forms.DockStyle.Fill;
             this.pieChart2.InnerLabelPosition = 70;
             this.pieChart2.InnerLabels = new MindFusion.Charting.StringCollection("");
-            this.pieChart2.InnerLabelType = MindFusion.Charting.LabelType.Percentage;
+            this.pieChart2.InnerLabelType = MindFusion.Charting.LabelType.Percents;
             this.pieChart2.LabelBrush = new MindFusion.Drawing.SolidBrush("#FFA1A1A1");
             this.pieChart2.LabelFont = new System.Drawing.Font("Tahoma", 8.25F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((byte)(204)));
             this.pieChart2.Location = new System.Drawing.Point(0, 0);
             this.pieChart2.Name = "pieChart2";
             this.pieChart2.OuterLabelBackground = new MindFusion.Drawing.SolidBrush("#FFFFFFE0");
-            this.pieChart2.OuterLabelBorder = MindFusion.Charting.Border.Pointed;
+            this.pieChart2.OuterLabelBorder = MindFusion.Charting.Border.Rectangle;
             this.pieChart2.OuterLabelOutline = new MindFusion.Drawing.Pen("0/#FFA1A1A1/0/0/0//0/0/10/");
             this.pieChart2.OuterLabels = new MindFusion.Charting.StringCollection("Development,Management,Marketing, Instruction, Provision, Consultation");
             this.pieChart2.OutlinePen = new MindFusion.Drawing.Pen("0/#FFA1A1A1/0/0/0//0/0/10/");

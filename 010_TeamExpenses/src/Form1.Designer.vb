@@ -34,7 +34,7 @@ Partial Class Form1
         Me.RadarChart1.InnerAxisPen = New MindFusion.Drawing.Pen("0/#FF7C460C/0/0/0//0/0/10/")
         Me.RadarChart1.LabelBrush = New MindFusion.Drawing.SolidBrush("#FF5E3810")
         Me.RadarChart1.LabelFont = New System.Drawing.Font("Tahoma", 10.0!)
-        Me.RadarChart1.LegendAlignment = MindFusion.Charting.Alignment.Far
+        Me.RadarChart1.LegendAlignment = MindFusion.Charting.Alignment.End
         Me.RadarChart1.LegendBrush = New MindFusion.Drawing.SolidBrush("#FF5E3810")
         Me.RadarChart1.LegendColumns = 2
         Me.RadarChart1.LegendFont = New System.Drawing.Font("Tahoma", 10.0!)
@@ -46,7 +46,7 @@ Partial Class Form1
         Me.RadarChart1.OuterAxisLabels = New MindFusion.Charting.StringCollection("IT,Logistics,Finance,Marketing,Sales")
         Me.RadarChart1.OuterAxisPen = New MindFusion.Drawing.Pen("0/#FF895823/0/0/0//0/0/10/")
         Me.RadarChart1.OuterLabels = New MindFusion.Charting.StringCollection("")
-        Me.RadarChart1.RadarType = MindFusion.Charting.RadarType.Radar
+        Me.RadarChart1.RadarType = MindFusion.Charting.RadarType.Radar2D
         Me.RadarChart1.Size = New System.Drawing.Size(500, 384)
         Me.RadarChart1.SpiderWeb = True
         Me.RadarChart1.SubTitleFont = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

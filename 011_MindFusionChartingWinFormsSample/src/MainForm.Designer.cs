@@ -63,7 +63,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.ProductInnovation
             this.pieChart1.Dock = System.Windows.Forms.DockStyle.Fill;
             this.pieChart1.InnerLabelPosition = 70;
             this.pieChart1.InnerLabels = new MindFusion.Charting.StringCollection("");
-            this.pieChart1.InnerLabelType = MindFusion.Charting.LabelType.Percent;
+            this.pieChart1.InnerLabelType = MindFusion.Charting.LabelType.Percents;
             this.pieChart1.LabelBrush = ((MindFusion.Drawing.Brush)(new MindFusion.Drawing.SolidBrush("#FFFFFFFF")));
             this.pieChart1.LabelFont = new System.Drawing.Font("Arial", 10.8F, System.Drawing.FontStyle.Bold);
             this.pieChart1.LegendAlignment = MindFusion.Charting.Alignment.Center;
@@ -75,7 +75,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.ProductInnovation
             this.pieChart1.Location = new System.Drawing.Point(0, 0);
             this.pieChart1.Name = "pieChart1";
             this.pieChart1.OuterLabels = new MindFusion.Charting.StringCollection("Set 1,Set 2,Set 3,Set 4,Set 5");
-            this.pieChart1.OuterLabelType = MindFusion.Charting.LabelType.Value;
+            this.pieChart1.OuterLabelType = MindFusion.Charting.LabelType.Data;
             this.pieChart1.OutlinePen = new MindFusion.Drawing.Pen("0/#FF000000/0/0/0//0/0/10/");
             this.pieChart1.PieceOutPercent = 30F;
             this.pieChart1.RadiusLength = 150F;

@@ -114,7 +114,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.DirStats
 			this.pieChart.Dock = System.Windows.Forms.DockStyle.Fill;
 			this.pieChart.InnerLabelPosition = 65;
 			this.pieChart.InnerLabels = new MindFusion.Charting.StringCollection("");
-			this.pieChart.InnerLabelType = MindFusion.Charting.LabelType.PercentageOfSum;
+			this.pieChart.InnerLabelType = MindFusion.Charting.LabelType.Percents;
 			this.pieChart.LabelFont = new System.Drawing.Font("Times New Roman", 9F);
 			this.pieChart.LegendLabels = new MindFusion.Charting.StringCollection("1 .exe file,3 .pdb file,3 .dll  file,2 .xml file");
 			this.pieChart.Location = new System.Drawing.Point(0, 368);
@@ -155,7 +155,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.DirStats
 			this.barChart.Location = new System.Drawing.Point(0, 0);
 			this.barChart.Name = "barChart";
 			this.barChart.PlotAreaMargins = new MindFusion.Charting.Margins("-1,-1,-1,-1");
-			this.barChart.ResizeType = MindFusion.Charting.WinForms.ResizeType.FixedPlotRatio;
+			this.barChart.ResizeType = MindFusion.Charting.WinForms.ResizeType.Fit;
 			this.barChart.Size = new System.Drawing.Size(486, 360);
 			this.barChart.SubTitleOffset = 5F;
 			this.barChart.TabIndex = 1;
@@ -166,16 +166,16 @@ namespace MindFusion.Charting.WinForms.Samples.CS.DirStats
 			this.barChart.XAxisSettings.AxisLength = 600F;
 			this.barChart.XAxisSettings.DrawZero = true;
 			this.barChart.XAxisSettings.LabelSuffix = "K";
-			this.barChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.NumberLarge;
-			this.barChart.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Normal;
+			this.barChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
+			this.barChart.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.General;
 			this.barChart.XAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this.barChart.XAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this.barChart.XLabels = new MindFusion.Charting.LabelsCollection("March,April,May,June;File 1;File 2;File 3");
-			this.barChart.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.NumberLarge;
+			this.barChart.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this.barChart.Y2AxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this.barChart.Y2AxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this.barChart.YAxisSettings.DrawZero = false;
-			this.barChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Text;
+			this.barChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.CustomText;
 			this.barChart.YAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this.barChart.YAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			// 

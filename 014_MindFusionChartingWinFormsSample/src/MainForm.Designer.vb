@@ -43,10 +43,10 @@ Partial Class MainForm
         Me.BarChart1.GridBrush = CType(New MindFusion.Drawing.SolidBrush("#FFFFC1E3"), MindFusion.Drawing.Brush)
         Me.BarChart1.GridOutlinePen = New MindFusion.Drawing.Pen("0/#FFC600F0/0/0/0//0/0/10/")
         Me.BarChart1.GridPen = New MindFusion.Drawing.Pen("2/#FFC600F0/0/0/0//0/0/10/")
-        Me.BarChart1.GridType = MindFusion.Charting.GridType.Rectangular
+        Me.BarChart1.GridType = MindFusion.Charting.GridType.Crossed
         Me.BarChart1.Horizontal = True
         Me.BarChart1.InnerLabelAlignment = System.Drawing.StringAlignment.Far
-        Me.BarChart1.InnerLabelType = MindFusion.Charting.LabelType.Variant
+        Me.BarChart1.InnerLabelType = MindFusion.Charting.LabelType.Data
         Me.BarChart1.LabelFont = New System.Drawing.Font("Times New Roman", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.BarChart1.Location = New System.Drawing.Point(0, 0)
         Me.BarChart1.Name = "BarChart1"
@@ -60,23 +60,23 @@ Partial Class MainForm
         Me.BarChart1.XAxisSettings.AxisDelta = 20.0R
         Me.BarChart1.XAxisSettings.AxisLength = 270!
         Me.BarChart1.XAxisSettings.DrawZero = True
-        Me.BarChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Normal
+        Me.BarChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale
         Me.BarChart1.XAxisSettings.MaxValue = 120.0R
         Me.BarChart1.XAxisSettings.MinValue = 0.0R
-        Me.BarChart1.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Money
+        Me.BarChart1.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Currency
         Me.BarChart1.XAxisSettings.TitleLabel = "Hours Spent Working on the Project"
         Me.BarChart1.XAxisSettings.TitleLabelBrush = CType(New MindFusion.Drawing.SolidBrush("#FF000000"), MindFusion.Drawing.Brush)
         Me.BarChart1.XAxisSettings.TitleLabelFont = New System.Drawing.Font("Times New Roman", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.BarChart1.XLabels = New MindFusion.Charting.LabelsCollection("March,April,May,June")
-        Me.BarChart1.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Normal
+        Me.BarChart1.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale
         Me.BarChart1.Y2AxisSettings.TitleLabelBrush = CType(New MindFusion.Drawing.SolidBrush("#FF000000"), MindFusion.Drawing.Brush)
         Me.BarChart1.Y2AxisSettings.TitleLabelFont = New System.Drawing.Font("Times New Roman", 12.0!)
         Me.BarChart1.YAxisSettings.DrawZero = False
-        Me.BarChart1.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Multiline
+        Me.BarChart1.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.CustomText
         Me.BarChart1.YAxisSettings.TitleLabel = "Employee Name"
         Me.BarChart1.YAxisSettings.TitleLabelBrush = CType(New MindFusion.Drawing.SolidBrush("#FF000000"), MindFusion.Drawing.Brush)
         Me.BarChart1.YAxisSettings.TitleLabelFont = New System.Drawing.Font("Times New Roman", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.BarChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.Normal
+        Me.BarChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.InRow
         Me.BarChart1.YLabels = New MindFusion.Charting.LabelsCollection("Mary, John, Melissa, David,Will")
         '
         'MainForm

@@ -41,17 +41,17 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Tourists
                 "/0/10/,n:0/#FF00FFFF/3/0/0//0/0/10/");
             this.lineChart1.Dock = System.Windows.Forms.DockStyle.Fill;
             this.lineChart1.GridPen = new MindFusion.Drawing.Pen("0/#FF000000/1/0/0//0/0/10/");
-            this.lineChart1.GridType = MindFusion.Charting.GridType.Horizontal;
+            this.lineChart1.GridType = MindFusion.Charting.GridType.HorScale;
             this.lineChart1.GridWidth = 40F;
             this.lineChart1.LabelAlignment = System.Drawing.StringAlignment.Far;
             this.lineChart1.LabelFont = new System.Drawing.Font("Verdana", 9.75F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((System.Byte)(204)));
-            this.lineChart1.LegendAlignment = MindFusion.Charting.Alignment.Vertical;
+            this.lineChart1.LegendAlignment = MindFusion.Charting.Alignment.Center;
             this.lineChart1.LegendColumns = 4;
             this.lineChart1.LegendFont = new System.Drawing.Font("Verdana", 8.25F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((System.Byte)(204)));
             this.lineChart1.LegendLabels = new MindFusion.Charting.StringCollection("Paradise,Ocean,Romance,Lorene");
             this.lineChart1.LegendPosition = MindFusion.Charting.Position.Top;
             this.lineChart1.LegendWidth = 400F;
-            this.lineChart1.LineType = MindFusion.Charting.LineTypes.Spline;
+            this.lineChart1.LineType = MindFusion.Charting.LineTypes.Line;
             this.lineChart1.Location = new System.Drawing.Point(0, 0);
             this.lineChart1.Name = "lineChart1";
             this.lineChart1.PlotAreaMargins = new MindFusion.Charting.Margins("-1,-1,-1,-1");
@@ -66,8 +66,8 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Tourists
             this.lineChart1.XAxisSettings.AxisLength = 400F;
             this.lineChart1.XAxisSettings.DrawZero = true;
             this.lineChart1.XAxisSettings.LabelFont = new System.Drawing.Font("Verdana", 8F);
-            this.lineChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.None;
-            this.lineChart1.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Logarithmic;
+            this.lineChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Empty;
+            this.lineChart1.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.General;
             this.lineChart1.XAxisSettings.TitleLabel = "Tourists (in millions)";
             this.lineChart1.XAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
             this.lineChart1.XAxisSettings.TitleLabelFont = new System.Drawing.Font("Verdana", 9.75F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((System.Byte)(0)));
@@ -75,20 +75,20 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Tourists
             this.lineChart1.XData = new MindFusion.Charting.SeriesCollection("1,2,3,4,5,6,7;1,1.5,2.5,3.5,4.5,5.5,6.5;2,2.3,3.2,3.8,4.2,4.8,5.1;3.12,4.18,4" +
                     ".98,5.45,6.12,6.79,7.01");
             this.lineChart1.XLabels = new MindFusion.Charting.LabelsCollection("81,110,150,250,1000,2000,3000;,100,145,171,500,1500,2500");
-            this.lineChart1.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Values;
+            this.lineChart1.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
             this.lineChart1.Y2AxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
             this.lineChart1.Y2AxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
             this.lineChart1.YAxisSettings.AxisDelta = 10;
             this.lineChart1.YAxisSettings.AxisLength = 200F;
             this.lineChart1.YAxisSettings.LabelFont = new System.Drawing.Font("Verdana", 8F);
-            this.lineChart1.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Values;
+            this.lineChart1.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
             this.lineChart1.YAxisSettings.MaxValue = 50;
             this.lineChart1.YAxisSettings.MinValue = 0;
-            this.lineChart1.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Time;
+            this.lineChart1.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.General;
             this.lineChart1.YAxisSettings.TitleLabel = "Profit (in millions)";
             this.lineChart1.YAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
             this.lineChart1.YAxisSettings.TitleLabelFont = new System.Drawing.Font("Verdana", 9.75F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((System.Byte)(0)));
-            this.lineChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.Horizontal;
+            this.lineChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.InRow;
             this.lineChart1.YData = new MindFusion.Charting.SeriesCollection("9,43,43,42.5,41.12,46.03,46.19,46.22;3.15,3.16,42.02,41.19,40.28,45.52,46.2;8" +
                     ".03,41.12,41.14,42.28,43.05,44.07,44.13;8.12,44.12,44.08,44.98,45.04,45.39,45.92" +
                     "");

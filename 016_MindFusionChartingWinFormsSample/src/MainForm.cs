@@ -88,7 +88,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.SecondY
 			this.lc.Name = "lc";
 			this.lc.Offset = 30F;
 			this.lc.PlotAreaMargins = new MindFusion.Charting.Margins("-1,-1,-1,-1");
-			this.lc.ResizeType = ResizeType.Both;
+			this.lc.ResizeType = ResizeType.Stretch;
 			this.lc.ShapeBrushes = new MindFusion.Drawing.BrushCollection("s:#FFB4FAB4,s:#FFFFDDDD");
 			this.lc.ShapePens = new MindFusion.Drawing.PenCollection("n:0/#FF0CB00C/0/0/0//0/0/10/,n:0/#FFFF4040/0/0/0//0/0/10/");
 			this.lc.Shapes = new MindFusion.Charting.ShapeCollection("Square,Square");
@@ -101,20 +101,20 @@ namespace MindFusion.Charting.WinForms.Samples.CS.SecondY
 			this.lc.TitleText = "CLIMATE SUMMARY";
 			this.lc.XAxisSettings.AxisLength = 400F;
 			this.lc.XAxisSettings.LabelBrush = new MindFusion.Drawing.SolidBrush("#FFFFFFFF");
-			this.lc.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Custom;
+			this.lc.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.CustomText;
 			this.lc.XAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FFFFFFFF");
 			this.lc.XAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this.lc.XData = new MindFusion.Charting.SeriesCollection("0,1,2,3,4,5,6,7,8,9,10,11");
 			this.lc.XLabels = new MindFusion.Charting.LabelsCollection("Jan, Feb, Mar, Apr, May, Jun, Jul, Aug, Sep, Oct, Nov, Dec");
 			this.lc.Y2AxisSettings.LabelBrush = new MindFusion.Drawing.SolidBrush("#FFFFFFFF");
 			this.lc.Y2AxisSettings.LabelSuffix = " mm";
-			this.lc.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Normal;
+			this.lc.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this.lc.Y2AxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.General;
 			this.lc.Y2AxisSettings.TitleLabel = "Rainfall";
 			this.lc.Y2AxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FFFFFFFF");
 			this.lc.Y2AxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this.lc.Y2AxisSettings.TitleLabelOffset = 10F;
-			this.lc.Y2AxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.FromBottomToTop;
+			this.lc.Y2AxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.BottomToTop;
 			this.lc.Y2ChartBrushes = new MindFusion.Drawing.BrushCollection("s:#FFFFFF40");
 			this.lc.Y2ChartPens = new MindFusion.Drawing.PenCollection("n:0/#FFFFFF40/0/0/0//0/0/10/");
 			this.lc.Y2Data = new MindFusion.Charting.SeriesCollection("65,77,92,105,90,65,77,96,102,72,89,101");
@@ -125,14 +125,14 @@ namespace MindFusion.Charting.WinForms.Samples.CS.SecondY
 			this.lc.YAxisSettings.AxisDelta = 5;
 			this.lc.YAxisSettings.LabelBrush = new MindFusion.Drawing.SolidBrush("#FFFFFFFF");
 			this.lc.YAxisSettings.LabelSuffix = "°";
-			this.lc.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Normal;
+			this.lc.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this.lc.YAxisSettings.MaxValue = 40;
 			this.lc.YAxisSettings.MinValue = -5;
 			this.lc.YAxisSettings.TitleLabel = "Temperature";
 			this.lc.YAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FFFFFFFF");
 			this.lc.YAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this.lc.YAxisSettings.TitleLabelOffset = 10F;
-			this.lc.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.FromBottomToTop;
+			this.lc.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.BottomToTop;
 			this.lc.YData = new MindFusion.Charting.SeriesCollection("-5,-1,3,7,16,26,32,30,23,14,7,1;2,4,6,12,20,29,37,33,26,17,9,3");
 			// 
 			// label1

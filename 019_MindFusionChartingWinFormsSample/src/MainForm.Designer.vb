@@ -83,34 +83,34 @@ Partial Class MainForm
 		Me.barChart.Depth3D = 15.0!
 		Me.barChart.DistBtwSeries = 0.0!
 		Me.barChart.GridPen = New MindFusion.Drawing.Pen("0/#FF000000/1/0/0//0/0/10/")
-		Me.barChart.GridType = MindFusion.Charting.GridType.Blank
+		Me.barChart.GridType = MindFusion.Charting.GridType.None
 		Me.barChart.GridWidth = 10.0!
 		Me.barChart.Location = New System.Drawing.Point(0, 0)
 		Me.barChart.Name = "barChart"
 		Me.barChart.Offset = 20.0!
 		Me.barChart.PlotAreaMargins = New MindFusion.Charting.Margins("-1,-1,-1,-1")
-		Me.barChart.ResizeType = MindFusion.Charting.ResizeType.All
+		Me.barChart.ResizeType = MindFusion.Charting.WinForms.ResizeType.Stretch
 		Me.barChart.Size = New System.Drawing.Size(704, 344)
 		Me.barChart.SubTitleFont = New System.Drawing.Font("Times New Roman", 12.0!)
 		Me.barChart.SubTitleText = "Subtitle"
 		Me.barChart.TabIndex = 0
 		Me.barChart.TitleText = "Title"
 		Me.barChart.XAxisSettings.LabelSpan = 0.0!
-		Me.barChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Custom
+		Me.barChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.CustomText
 		Me.barChart.XAxisSettings.TitleLabelBrush = CType(New MindFusion.Drawing.SolidBrush("#FF000000"), MindFusion.Drawing.Brush)
 		Me.barChart.XAxisSettings.TitleLabelFont = New System.Drawing.Font("Times New Roman", 12.0!)
-		Me.barChart.XAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.Normal
+		Me.barChart.XAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.InRow
 		Me.barChart.XLabels = New MindFusion.Charting.LabelsCollection("March,April,May,June")
-		Me.barChart.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Numeric
+		Me.barChart.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale
 		Me.barChart.Y2AxisSettings.TitleLabelBrush = CType(New MindFusion.Drawing.SolidBrush("#FF000000"), MindFusion.Drawing.Brush)
 		Me.barChart.Y2AxisSettings.TitleLabelFont = New System.Drawing.Font("Times New Roman", 12.0!)
-		Me.barChart.Y2AxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.Normal
+		Me.barChart.Y2AxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.InRow
 		Me.barChart.YAxisSettings.AxisLength = 200.0!
-		Me.barChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Numeric
+		Me.barChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale
 		Me.barChart.YAxisSettings.MaxValue = CType(100.0!, Double)
 		Me.barChart.YAxisSettings.TitleLabelBrush = CType(New MindFusion.Drawing.SolidBrush("#FF000000"), MindFusion.Drawing.Brush)
 		Me.barChart.YAxisSettings.TitleLabelFont = New System.Drawing.Font("Times New Roman", 12.0!)
-		Me.barChart.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.Normal
+		Me.barChart.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.InRow
 		'
 		'Label1
 		'

@@ -36,14 +36,14 @@ Partial Class MainForm
         Me.LineChart2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.LineChart2.LabelAlignment = System.Drawing.StringAlignment.Far
         Me.LineChart2.LabelFont = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.LineChart2.LegendAlignment = MindFusion.Charting.Alignment.Far
+        Me.LineChart2.LegendAlignment = MindFusion.Charting.Alignment.End
         Me.LineChart2.LegendFont = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.LineChart2.LegendLabels = New MindFusion.Charting.StringCollection("45 thousand litres,64 thousand litres,18.02 thousand litres,33.03 thousand lit" & _
         "res,50.21 thousand litres")
         Me.LineChart2.LegendPen = Nothing
         Me.LineChart2.LegendPosition = MindFusion.Charting.Position.Right
         Me.LineChart2.LegendWidth = 120.0!
-        Me.LineChart2.LineType = MindFusion.Charting.LineTypes.Spline
+        Me.LineChart2.LineType = MindFusion.Charting.LineTypes.Line
         Me.LineChart2.Location = New System.Drawing.Point(0, 0)
         Me.LineChart2.MaxBubbleRadius = 40.0!
         Me.LineChart2.MinBubbleRadius = 20.0!
@@ -57,15 +57,15 @@ Partial Class MainForm
         Me.LineChart2.TitleOffset = 5.0!
         Me.LineChart2.TitleText = "Beer Consumption"
         Me.LineChart2.XAxisSettings.AxisLength = 200.0!
-        Me.LineChart2.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.YearsOnly
+        Me.LineChart2.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.ChartData
         Me.LineChart2.XAxisSettings.TitleLabel = "Years"
         Me.LineChart2.XAxisSettings.TitleLabelBrush = New MindFusion.Drawing.SolidBrush("#FF000000")
         Me.LineChart2.XAxisSettings.TitleLabelFont = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.LineChart2.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.None
+        Me.LineChart2.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Empty
         Me.LineChart2.Y2AxisSettings.TitleLabelBrush = New MindFusion.Drawing.SolidBrush("#FF000000")
         Me.LineChart2.Y2AxisSettings.TitleLabelFont = New System.Drawing.Font("Times New Roman", 12.0!)
-        Me.LineChart2.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.None
-        Me.LineChart2.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Thousands
+        Me.LineChart2.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Empty
+        Me.LineChart2.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Number
         Me.LineChart2.YAxisSettings.TitleLabelBrush = New MindFusion.Drawing.SolidBrush("#FF000000")
         Me.LineChart2.YAxisSettings.TitleLabelFont = New System.Drawing.Font("Times New Roman", 12.0!)
         '

@@ -37,7 +37,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Income
 		{
 			InitializeComponent();
 			
-			lineChart.LineType = LineTypes.LinesSplineWithMarkers;
+			lineChart.LineType = LineTypes.Line | LineTypes.Scatter;
 			// Clearing first leaves the single series with only the LightCyan pen instead of the
 			// designer pen.
 			lineChart.ChartPens.Clear();
@@ -91,16 +91,16 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Income
 			// 
 			this.lineChart.AccessibleRole = System.Windows.Forms.AccessibleRole.Chart;
 			this.lineChart.BackgroundBrush = new MindFusion.Drawing.SolidBrush("#FFFFFFF0");
-			this.lineChart.BkgrImagePos = MindFusion.Charting.ImagePos.Center;
+			this.lineChart.BkgrImagePos = MindFusion.Charting.WinForms.ImagePos.Center;
 			this.lineChart.ChartImage = ((System.Drawing.Image)(resources.GetObject("lineChart.ChartImage")));
-			this.lineChart.ChartImagePos = MindFusion.Charting.ImagePos.Fit;
+			this.lineChart.ChartImagePos = MindFusion.Charting.WinForms.ImagePos.Fit;
 			this.lineChart.ChartPens = new MindFusion.Drawing.PenCollection("n:0/#FF0CB00C/1/0/0//0/0/10/");
 			this.lineChart.DataMember = "Income";
 			this.lineChart.DataSource = this.data;
 			this.lineChart.Depth3D = 20F;
 			this.lineChart.DistBtwSeries = 0F;
 			this.lineChart.Dock = System.Windows.Forms.DockStyle.Top;
-			this.lineChart.GridType = MindFusion.Charting.GridType.VertHorzLines;
+			this.lineChart.GridType = MindFusion.Charting.GridType.Crossed;
 			this.lineChart.LabelFont = new System.Drawing.Font("Microsoft Sans Serif", 10F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.World);
 			this.lineChart.LineType = MindFusion.Charting.LineTypes.Line;
 			this.lineChart.Location = new System.Drawing.Point(0, 3);
@@ -113,7 +113,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Income
 			this.lineChart.TitleFont = new System.Drawing.Font("Times New Roman", 22F);
 			this.lineChart.TitleText = "Gross income";
 			this.lineChart.XAxisSettings.AxisLength = 500F;
-			this.lineChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.NoAxis;
+			this.lineChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.CustomText;
 			this.lineChart.XAxisSettings.MaxValue = 6;
 			this.lineChart.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Number;
 			this.lineChart.XData = new MindFusion.Charting.SeriesCollection("0,1,2,3,4,5,6,7,8,9,10,11");
@@ -122,9 +122,9 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Income
 			this.lineChart.XLabelsFields = "Year";
 			this.lineChart.YAxisSettings.DivisionCoef = 1000;
 			this.lineChart.YAxisSettings.DivisionLabel = "in thousands";
-			this.lineChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Standard;
+			this.lineChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this.lineChart.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Number;
-			this.lineChart.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.Horizontal;
+			this.lineChart.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.InRow;
 			this.lineChart.YData = new MindFusion.Charting.SeriesCollection("0,1,2,3,4,5,6,7,8,9,10,11");
 			this.lineChart.YDataFields = "GrossIncm";
 			this.lineChart.YLabels = new MindFusion.Charting.LabelsCollection("0,1,2,3,4,5,6,7,8,9,10,11");
@@ -148,7 +148,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Income
 			this.pieChart.Dock = System.Windows.Forms.DockStyle.Fill;
 			this.pieChart.InnerLabelPosition = 70;
 			this.pieChart.InnerLabels = new MindFusion.Charting.StringCollection("");
-			this.pieChart.InnerLabelType = MindFusion.Charting.LabelType.Percent;
+			this.pieChart.InnerLabelType = MindFusion.Charting.LabelType.Percents;
 			this.pieChart.Location = new System.Drawing.Point(0, 267);
 			this.pieChart.Name = "pieChart";
 			this.pieChart.OuterLabels = new MindFusion.Charting.StringCollection("0,1,2,3,4,5,6,7,8,9,10,11");
@@ -250,15 +250,15 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Income
 				// starting layout.
 				lineChart.Horizontal = false;
 
-				lineChart.GridType = GridType.VertHorzLines;
+				lineChart.GridType = GridType.Crossed;
 
-				lineChart.XAxisSettings.LabelType = AxisLabelType.NoAxis;
+				lineChart.XAxisSettings.LabelType = AxisLabelType.CustomText;
 				lineChart.XAxisSettings.MaxValue = 6;
 				lineChart.XAxisSettings.AxisLength = 500;
 				lineChart.XAxisSettings.DivisionCoef = Double.NaN;
 				lineChart.XAxisSettings.DivisionLabel = "";
 
-				lineChart.YAxisSettings.LabelType = AxisLabelType.Standard;
+				lineChart.YAxisSettings.LabelType = AxisLabelType.AutoScale;
 				// Income values are divided for display: 250000 shows as 250 under "in thousands".
 				lineChart.YAxisSettings.DivisionCoef = 1000;
 				lineChart.YAxisSettings.DivisionLabel = "in thousands";
@@ -275,21 +275,21 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Income
 				lineChart.YLabels.Clear();
 
 				lineChart.UpdateChart();
-				lineChart.ResizeType = ResizeType.ResizeWidth;
+				lineChart.ResizeType = ResizeType.Fit;
 			}
 			else
 			{
 				lineChart.Horizontal = true;
 
-				lineChart.GridType = GridType.HorzVertLines;
+				lineChart.GridType = GridType.Crossed;
 
-				lineChart.YAxisSettings.LabelType = AxisLabelType.NoAxis;
+				lineChart.YAxisSettings.LabelType = AxisLabelType.CustomText;
 				lineChart.YAxisSettings.MaxValue = 6;
 				lineChart.YAxisSettings.AxisLength = 500;
 				lineChart.YAxisSettings.DivisionCoef = Double.NaN;
 				lineChart.YAxisSettings.DivisionLabel = "";
 
-				lineChart.XAxisSettings.LabelType = AxisLabelType.Standard;
+				lineChart.XAxisSettings.LabelType = AxisLabelType.AutoScale;
 				lineChart.XAxisSettings.DivisionCoef = 1000;
 				lineChart.XAxisSettings.DivisionLabel = "in thousands";
 				lineChart.XAxisSettings.MaxValue = Double.NaN;
@@ -303,7 +303,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Income
 				lineChart.XLabels.Clear();
 
 				lineChart.UpdateChart();
-				lineChart.ResizeType = ResizeType.ResizeHeight;
+				lineChart.ResizeType = ResizeType.Fit;
 			}
 		}
 		#endregion

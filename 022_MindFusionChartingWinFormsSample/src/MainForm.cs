@@ -17,7 +17,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.InterestRates
 			// Replaces the designer's two circles so the second series draws diamond markers.
 			lineChart1.Shapes.Clear();
 			lineChart1.Shapes.Add(Shape.Circle);
-			lineChart1.Shapes.Add(Shape.Diamond);
+			lineChart1.Shapes.Add(Shape.Rhombus);
 
 			//defining the properties for the horizontal axis
 			lineChart1.XAxisSettings.MinValue = Double.NaN;
@@ -54,7 +54,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.InterestRates
 				));
 
 			lineChart1.XAxisSettings.DataFormat = DataFormat.DateTime;
-			lineChart1.XAxisSettings.DateTimeFormat = DateTimeFormat.MonthShort;
+			lineChart1.XAxisSettings.DateTimeFormat = DateTimeFormat.MonthDateTime;
 			lineChart1.XAxisSettings.RotationAngle = 30f;
 			lineChart1.XAxisSettings.DrawZero = false;
 
@@ -109,25 +109,25 @@ namespace MindFusion.Charting.WinForms.Samples.CS.InterestRates
 			this.lineChart1.TitleText = "BBM Financial Group";
 			this.lineChart1.XAxisSettings.AxisDelta = 1;
 			this.lineChart1.XAxisSettings.DrawZero = true;
-			this.lineChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Auto;
+			this.lineChart1.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this.lineChart1.XAxisSettings.MaxValue = 11;
 			this.lineChart1.XAxisSettings.MinValue = 0;
-			this.lineChart1.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.NoDecimals;
+			this.lineChart1.XAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Fixed_point_0Digits;
 			this.lineChart1.XAxisSettings.TitleLabel = "Time Period";
 			this.lineChart1.XAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this.lineChart1.XAxisSettings.TitleLabelFont = new System.Drawing.Font("Tahoma", 9.75F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((System.Byte)(0)));
 			this.lineChart1.XAxisSettings.TitleLabelOffset = 10F;
 			this.lineChart1.XData = new MindFusion.Charting.SeriesCollection("0,1,2,3,4,5,6,7,8,9,10,11");
 			this.lineChart1.XLabels = new MindFusion.Charting.LabelsCollection("Jan,Feb,Mar,Apr,May,Jun,Jul,Aug,Sept,Oct,Nov,Dec");
-			this.lineChart1.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Auto;
+			this.lineChart1.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this.lineChart1.Y2AxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this.lineChart1.Y2AxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
-			this.lineChart1.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Auto;
-			this.lineChart1.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.TwoDecimals;
+			this.lineChart1.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
+			this.lineChart1.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Fixed_point;
 			this.lineChart1.YAxisSettings.TitleLabel = "Rate";
 			this.lineChart1.YAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this.lineChart1.YAxisSettings.TitleLabelFont = new System.Drawing.Font("Tahoma", 9.75F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((System.Byte)(0)));
-			this.lineChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.NonRotated;
+			this.lineChart1.YAxisSettings.TitleLabelOrientation = MindFusion.Charting.LabelOrientation.InRow;
 			this.lineChart1.YData = new MindFusion.Charting.SeriesCollection("0.4,2.5,1.6,1.9,0.12,1.03,0.9,1.8,1.5,1.9,1.6,0.7;" +
 				"3.8,2.9,2.7,4.12,3.09,4.1,3.8,2.9,3.7,2.8,4.1,4.6");
 			this.lineChart1.YLabels = new MindFusion.Charting.LabelsCollection("March,April,May,June");

@@ -226,6 +226,7 @@ namespace MindFusion.Charting
 			numberFormats.Add("C", NumberFormat.Currency);
 			numberFormats.Add("F", NumberFormat.Fixed_point);
 			numberFormats.Add("F0", NumberFormat.Fixed_point_0Digits);
+			numberFormats.Add("F1", NumberFormat.Fixed_point_1Digit);
 			numberFormats.Add("F6", NumberFormat.Fixed_point_6Digits);
 			numberFormats.Add("G", NumberFormat.General);
 			numberFormats.Add("G2", NumberFormat.General_2Digits);

@@ -237,8 +237,8 @@ namespace MindFusion.Charting
 				fit[i] = 0;
 			int charsFit = 0;
 			// The selected font must be restored, the HFONT deleted and the DC released before
-			// ChartGraphics is used again. If the call throws NullReferenceException, or Gdi32
-			// can't be loaded, charsFit stays 0 and the caller returns "".
+			// ChartGraphics is used again. If the call throws NullReferenceException, charsFit
+			// stays 0 and the caller returns ""; where Gdi32 can't be loaded, GDI+ counts them.
 			IntPtr dc = chart.ChartGraphics.GetHdc();
 			IntPtr hf = font.ToHfont();
 			IntPtr old = IntPtr.Zero;
@@ -263,8 +263,16 @@ namespace MindFusion.Charting
 			catch (System.TypeLoadException)
 			{
 				// done for Mono: Gdi32 doesn't load there
+				charsFit = -1;
 			}
 			chart.ChartGraphics.ReleaseHdc(dc);
+			if (charsFit < 0)
+			{
+				charsFit = 0;
+				while (charsFit < theText.Length &&
+					CalculateTextSize(theText.Substring(0, charsFit + 1), font).Width <= availableSpace)
+					charsFit++;
+			}
 				
 			return charsFit;
 		}

@@ -87,5 +87,11 @@ namespace MindFusion.Charting
 		/// Scientific notation, 10 decimal places.
 		/// </summary>
 		Scientific_10Digits,
+
+
+		/// <summary>
+		/// Fixed point, 1 decimal place.
+		/// </summary>
+		Fixed_point_1Digit,
 	}
 }

@@ -282,7 +282,7 @@ namespace MindFusion.Charting
 					case LabelType.Data:
 						if(double.IsNaN(this.divisionCoef))
 						{
-							piece.outerLabel = formatNumber((double)data[i], this.outerLabelFormat, this.labelSuffix, this.labelPrefix);
+							piece.outerLabel = formatNumber((double)data[i], this.outerLabelFormat, this.labelPrefix, this.labelSuffix);
 						}
 						else
 						{
@@ -290,12 +290,12 @@ namespace MindFusion.Charting
 							// Otherwise this branch leaves the label unset.
 							if(divisionCoef > 1)
 								piece.outerLabel = formatNumber(((double)data[i] / divisionCoef),
-									this.outerLabelFormat,this.labelSuffix, this.labelPrefix);
+									this.outerLabelFormat,this.labelPrefix, this.labelSuffix);
 						}
 						break;
 					case LabelType.Percents:
 						double percent = (double)this.pieSegmentPercents[i];
-						string nr = formatNumber(percent * 100, this.outerLabelFormat, labelSuffix, labelPrefix);
+						string nr = formatNumber(percent * 100, this.outerLabelFormat, labelPrefix, labelSuffix);
 						// The percent sign is added after the suffix, so a suffix "x" gives
 						// "25.00x%".
 						nr = nr.Insert(nr.Length, "%");
@@ -325,18 +325,18 @@ namespace MindFusion.Charting
 					case LabelType.Data:
 						if(double.IsNaN(this.divisionCoef))
 						{
-							piece.innerLabel = formatNumber((double)data[i], innerLabelFormat, labelSuffix, labelPrefix);
+							piece.innerLabel = formatNumber((double)data[i], innerLabelFormat, labelPrefix, labelSuffix);
 						}
 						else
 						{
 							if(divisionCoef > 1)
 								piece.innerLabel = formatNumber(((double)data[i] / divisionCoef),
-									this.innerLabelFormat,this.labelSuffix, this.labelPrefix);
+									this.innerLabelFormat,this.labelPrefix, this.labelSuffix);
 						}
 						break;
 					case LabelType.Percents:
 						double percent = (double)this.pieSegmentPercents[i];
-						string nr = formatNumber(percent * 100, this.innerLabelFormat, labelSuffix, labelPrefix);
+						string nr = formatNumber(percent * 100, this.innerLabelFormat, labelPrefix, labelSuffix);
 						nr = nr.Insert(nr.Length, "%");
 						piece.innerLabel = nr;
 						break;

@@ -29,6 +29,12 @@ namespace MindFusion.Charting
 		/// <summary>
 		/// Point is represented by triangle.
 		/// </summary>
-		Triangle
+		Triangle,
+
+
+		/// <summary>
+		/// No marker is drawn for the point.
+		/// </summary>
+		None
 	}
 }

@@ -133,7 +133,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Demo
 			_barChart.LegendLabels.Add("Sections");
 
 			// This runs after InitializeComponent, so 45 degrees replaces the designer's 30.
-			_barChart.XAxisSettings.LabelType = AxisLabelType.UserDefined;
+			_barChart.XAxisSettings.LabelType = AxisLabelType.CustomText;
 			_barChart.XAxisSettings.RotationAngle = 45.0f;
 			_barChart.XLabels = new string[] { "Processes", "Threads",
 				"Events", "Semaphores", "Mutexes", "Sections" };
@@ -213,7 +213,7 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Demo
 			this._lineChart.Dock = System.Windows.Forms.DockStyle.Top;
 			this._lineChart.LabelAlignment = System.Drawing.StringAlignment.Far;
 			this._lineChart.LegendOffset = 15F;
-			this._lineChart.LineType = MindFusion.Charting.LineTypes.Combined;
+			this._lineChart.LineType = MindFusion.Charting.LineTypes.Area | MindFusion.Charting.LineTypes.Line;
 			this._lineChart.Location = new System.Drawing.Point(0, 0);
 			this._lineChart.Name = "_lineChart";
 			this._lineChart.PlotAreaMargins = new MindFusion.Charting.Margins("-1,-1,-1,-1");
@@ -225,15 +225,15 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Demo
 			this._lineChart.TitleFont = new System.Drawing.Font("Tahoma", 14F);
 			this._lineChart.TitleOffset = 5F;
 			this._lineChart.TitleText = "Memory";
-			this._lineChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.NumericSimple;
+			this._lineChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this._lineChart.XAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this._lineChart.XAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this._lineChart.XData = new MindFusion.Charting.SeriesCollection("100,20,80.5,53.33");
-			this._lineChart.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Auto;
+			this._lineChart.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this._lineChart.Y2AxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this._lineChart.Y2AxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
-			this._lineChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Auto;
-			this._lineChart.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.FixedPoint1;
+			this._lineChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
+			this._lineChart.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Fixed_point_1Digit;
 			this._lineChart.YAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this._lineChart.YAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this._lineChart.YData = new MindFusion.Charting.SeriesCollection("45,64,18.2,33.03");
@@ -265,16 +265,16 @@ namespace MindFusion.Charting.WinForms.Samples.CS.Demo
 			this._barChart.TitleFont = new System.Drawing.Font("Tahoma", 10F);
 			this._barChart.TitleOffset = 5F;
 			this._barChart.TitleText = "System resources";
-			this._barChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.UserDefined;
+			this._barChart.XAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.CustomText;
 			this._barChart.XAxisSettings.RotationAngle = 30F;
 			this._barChart.XAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this._barChart.XAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			this._barChart.XLabels = new MindFusion.Charting.LabelsCollection("March,April,May,June");
-			this._barChart.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Auto;
+			this._barChart.Y2AxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
 			this._barChart.Y2AxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this._barChart.Y2AxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
-			this._barChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.Auto;
-			this._barChart.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.FixedPoint1;
+			this._barChart.YAxisSettings.LabelType = MindFusion.Charting.AxisLabelType.AutoScale;
+			this._barChart.YAxisSettings.NumberFormat = MindFusion.Charting.NumberFormat.Fixed_point_1Digit;
 			this._barChart.YAxisSettings.TitleLabelBrush = new MindFusion.Drawing.SolidBrush("#FF000000");
 			this._barChart.YAxisSettings.TitleLabelFont = new System.Drawing.Font("Times New Roman", 12F);
 			// 

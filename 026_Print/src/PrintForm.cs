@@ -62,7 +62,9 @@ namespace Print
 		{
 			// The chart fits on one page, so printing stops here.
 			e.HasMorePages = false;
-			Metafile m = pieChart.CreateMetafile();
+			// Mono records a Metafile but draws it back blank: there the same picture comes from a
+			// Bitmap.
+			Image m = MindFusion.Charting.WinForms.Chart.MetafilesDrawBack ? (Image)pieChart.CreateMetafile() : pieChart.CreateBitmap();
 			e.Graphics.DrawImage(m, 0, 0);
 			// The metafile is only needed for this page, so it is released after drawing.
 			m.Dispose();

@@ -136,6 +136,17 @@ namespace MindFusion.Drawing
 			return blend;
 		}
 
+		/// <summary>
+		/// A System.Drawing blend is taken wherever this one is, e.g. as InterpolationColors.
+		/// </summary>
+		public static implicit operator ColorBlend(D2.ColorBlend blend)
+		{
+			ColorBlend result = new ColorBlend(0);
+			result.colors = blend.Colors;
+			result.positions = blend.Positions;
+			return result;
+		}
+
 		internal ColorBlend Copy()
 		{
 			ColorBlend copy = new ColorBlend(0);

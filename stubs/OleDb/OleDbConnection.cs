@@ -61,7 +61,9 @@ namespace System.Data.OleDb
 
 		/// <summary>
 		/// Turns backslashes into this system's separator. A relative path is taken from the
-		/// current directory, or from the program's folder when the file is not found there.
+		/// current directory, or from the program's folder when the file is not found there. A
+		/// full path to a missing file (one beside the exe of a process that hosts the program)
+		/// is taken as the file of that name in the program's folder.
 		/// </summary>
 		private static string DatabasePath(string dataSource)
 		{
@@ -69,6 +71,10 @@ namespace System.Data.OleDb
 			if (!Path.IsPathRooted(path) && !File.Exists(path))
 			{
 				path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, path);
+			}
+			else if (!File.Exists(path))
+			{
+				path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Path.GetFileName(path));
 			}
 
 			return Path.GetFullPath(path);

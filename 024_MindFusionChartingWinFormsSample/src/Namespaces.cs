@@ -1,0 +1,2 @@
+// The namespace that SharesForm imports without using any of its types.
+namespace MindFusion.Charting.Collections { }
