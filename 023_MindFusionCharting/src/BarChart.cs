@@ -595,9 +595,9 @@ namespace MindFusion.Charting
 			// Bar values belong to x when horizontal and to y when vertical. The other axis is
 			// filled in by CompleteAndParseX/YData.
 			if(this.Horizontal)
-				this.xData = this.data;
+				this.xData = new ArrayList(this.data);
 			else
-				this.yData = this.data;
+				this.yData = new ArrayList(this.data);
 
 			if(this.legendLabels.Count > 0)
 				this.PrepareLegend();

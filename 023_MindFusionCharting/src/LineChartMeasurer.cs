@@ -1065,7 +1065,7 @@ namespace MindFusion.Charting
 			chart.distBtwSeriesCalc = chart.DistBtwSeries;
 		
 			int count = 0;
-			if((chart.LineType & LineTypes.Scatter) != 0 || (chart.LineType & LineTypes.Area) != 0)
+			if((chart.LineType & LineTypes.Line3D) != 0 || (chart.LineType & LineTypes.Area3D) != 0)
 			{
 				count = chart.Coordinates.Count + chart.summaryValuesHolder.Count + chart.Coordinates2.Count;
 			}

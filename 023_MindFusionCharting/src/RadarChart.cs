@@ -485,7 +485,7 @@ namespace MindFusion.Charting
 				{ 
 					double n= (minValueCalc + i * step);
 					string str = "";
-					str = formatNumber( n, innerLabelFormat, labelSuffix, labelPrefix );
+					str = formatNumber( n, innerLabelFormat, labelPrefix, labelSuffix );
 					labels.Add(str);
 				}
 			}

@@ -264,7 +264,7 @@ namespace MindFusion.Charting
 				{
 					// Degree labels appear only for the polar types. They are measured from the
 					// start angle, giving 0º, 60º, and so on for 6 spokes.
-					axisLabel = chart.formatNumber(i * chart.segmentAngle, chart.OuterLabelFormat, chart.LabelSuffix, chart.LabelPrefix);
+					axisLabel = chart.formatNumber(i * chart.segmentAngle, chart.OuterLabelFormat, chart.LabelPrefix, chart.LabelSuffix);
 					axisLabel += "º";
 				}
 				else if ( chart.OuterAxisLabelType == AxisLabelType.CustomText &&

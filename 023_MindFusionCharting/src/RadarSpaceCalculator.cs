@@ -125,7 +125,7 @@ namespace MindFusion.Charting
 
 			if (chart.InnerAxisLabelType == AxisLabelType.AutoScale)
 			{
-				lastInnerAxisLabel = chart.formatNumber(chart.maxValueCalc, chart.InnerLabelFormat, chart.LabelSuffix, chart.LabelPrefix);
+				lastInnerAxisLabel = chart.formatNumber(chart.maxValueCalc, chart.InnerLabelFormat, chart.LabelPrefix, chart.LabelSuffix);
 			}
 			else 
 			{
