@@ -17,57 +17,21 @@ using SolidBrush = MindFusion.Drawing.SolidBrush;
 namespace Charting.Tests
 {
 	/// <summary>
-	/// A GdiGraphics that also keeps the text the chart draws.
+	/// A GdiGraphics that also keeps the text the chart draws: it takes over the interface's
+	/// DrawString calls and leaves the rest to GdiGraphics.
 	/// </summary>
-	internal sealed class TextRecordingGraphics : MindFusion.Drawing.IGraphics
+	internal sealed class TextRecordingGraphics : MindFusion.Drawing.GdiGraphics, MindFusion.Drawing.IGraphics
 	{
-		private readonly MindFusion.Drawing.GdiGraphics g;
 		public readonly List<string> Texts = new List<string>();
 
-		public TextRecordingGraphics(Graphics graphics)
-		{
-			g = new MindFusion.Drawing.GdiGraphics(graphics);
-		}
+		public TextRecordingGraphics(Graphics graphics) : base(graphics) { }
 
-		public SmoothingMode SmoothingMode { get { return g.SmoothingMode; } set { g.SmoothingMode = value; } }
-		public TextRenderingHint TextRenderingHint { get { return g.TextRenderingHint; } set { g.TextRenderingHint = value; } }
-		public GraphicsUnit PageUnit { get { return g.PageUnit; } set { g.PageUnit = value; } }
-		public float PageScale { get { return g.PageScale; } set { g.PageScale = value; } }
-		public float DpiX { get { return g.DpiX; } }
-		public float DpiY { get { return g.DpiY; } }
-		public void DrawLine(System.Drawing.Pen pen, float x1, float y1, float x2, float y2) { g.DrawLine(pen, x1, y1, x2, y2); }
-		public void DrawLine(System.Drawing.Pen pen, PointF pt1, PointF pt2) { g.DrawLine(pen, pt1, pt2); }
-		public void DrawRectangle(System.Drawing.Pen pen, float x, float y, float width, float height) { g.DrawRectangle(pen, x, y, width, height); }
-		public void DrawRectangle(System.Drawing.Pen pen, Rectangle rect) { g.DrawRectangle(pen, rect); }
-		public void FillRectangle(System.Drawing.Brush brush, float x, float y, float width, float height) { g.FillRectangle(brush, x, y, width, height); }
-		public void FillRectangle(System.Drawing.Brush brush, RectangleF rect) { g.FillRectangle(brush, rect); }
-		public void DrawPolygon(System.Drawing.Pen pen, PointF[] points) { g.DrawPolygon(pen, points); }
-		public void FillPolygon(System.Drawing.Brush brush, PointF[] points) { g.FillPolygon(brush, points); }
-		public void DrawPath(System.Drawing.Pen pen, GraphicsPath path) { g.DrawPath(pen, path); }
-		public void FillPath(System.Drawing.Brush brush, GraphicsPath path) { g.FillPath(brush, path); }
-		public void DrawEllipse(System.Drawing.Pen pen, float x, float y, float width, float height) { g.DrawEllipse(pen, x, y, width, height); }
-		public void DrawEllipse(System.Drawing.Pen pen, RectangleF rect) { g.DrawEllipse(pen, rect); }
-		public void FillEllipse(System.Drawing.Brush brush, float x, float y, float width, float height) { g.FillEllipse(brush, x, y, width, height); }
-		public void FillEllipse(System.Drawing.Brush brush, RectangleF rect) { g.FillEllipse(brush, rect); }
-		public void DrawImage(Image image, float x, float y) { g.DrawImage(image, x, y); }
-		public void DrawImage(Image image, RectangleF rect) { g.DrawImage(image, rect); }
-		public void DrawString(string s, Font font, System.Drawing.Brush brush, float x, float y) { Texts.Add(s); g.DrawString(s, font, brush, x, y); }
-		public void DrawString(string s, Font font, System.Drawing.Brush brush, float x, float y, StringFormat format) { Texts.Add(s); g.DrawString(s, font, brush, x, y, format); }
-		public void DrawString(string s, Font font, System.Drawing.Brush brush, PointF point) { Texts.Add(s); g.DrawString(s, font, brush, point); }
-		public void DrawString(string s, Font font, System.Drawing.Brush brush, PointF point, StringFormat format) { Texts.Add(s); g.DrawString(s, font, brush, point, format); }
-		public void DrawString(string s, Font font, System.Drawing.Brush brush, RectangleF rect) { Texts.Add(s); g.DrawString(s, font, brush, rect); }
-		public void DrawString(string s, Font font, System.Drawing.Brush brush, RectangleF rect, StringFormat format) { Texts.Add(s); g.DrawString(s, font, brush, rect, format); }
-		public SizeF MeasureString(string text, Font font) { return g.MeasureString(text, font); }
-		public SizeF MeasureString(string text, Font font, int width) { return g.MeasureString(text, font, width); }
-		public SizeF MeasureString(string text, Font font, SizeF layoutArea, StringFormat format) { return g.MeasureString(text, font, layoutArea, format); }
-		public SizeF MeasureString(string text, Font font, int width, StringFormat format) { return g.MeasureString(text, font, width, format); }
-		public GraphicsState Save() { return g.Save(); }
-		public void Restore(GraphicsState state) { g.Restore(state); }
-		public void TranslateTransform(float dx, float dy) { g.TranslateTransform(dx, dy); }
-		public void RotateTransform(float angle) { g.RotateTransform(angle); }
-		public IntPtr GetHdc() { return g.GetHdc(); }
-		public void ReleaseHdc(IntPtr hdc) { g.ReleaseHdc(hdc); }
-		public void Dispose() { g.Dispose(); }
+		void MindFusion.Drawing.IGraphics.DrawString(string s, Font font, System.Drawing.Brush brush, float x, float y) { Texts.Add(s); DrawString(s, font, brush, x, y); }
+		void MindFusion.Drawing.IGraphics.DrawString(string s, Font font, System.Drawing.Brush brush, float x, float y, StringFormat format) { Texts.Add(s); DrawString(s, font, brush, x, y, format); }
+		void MindFusion.Drawing.IGraphics.DrawString(string s, Font font, System.Drawing.Brush brush, PointF point) { Texts.Add(s); DrawString(s, font, brush, point); }
+		void MindFusion.Drawing.IGraphics.DrawString(string s, Font font, System.Drawing.Brush brush, PointF point, StringFormat format) { Texts.Add(s); DrawString(s, font, brush, point, format); }
+		void MindFusion.Drawing.IGraphics.DrawString(string s, Font font, System.Drawing.Brush brush, RectangleF rect) { Texts.Add(s); DrawString(s, font, brush, rect); }
+		void MindFusion.Drawing.IGraphics.DrawString(string s, Font font, System.Drawing.Brush brush, RectangleF rect, StringFormat format) { Texts.Add(s); DrawString(s, font, brush, rect, format); }
 	}
 
 	public class CoreRulesTests
