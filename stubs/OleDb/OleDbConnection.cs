@@ -68,14 +68,9 @@ namespace System.Data.OleDb
 		private static string DatabasePath(string dataSource)
 		{
 			string path = dataSource.Replace('\\', Path.DirectorySeparatorChar);
-			if (!Path.IsPathRooted(path) && !File.Exists(path))
-			{
-				path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, path);
-			}
-			else if (!File.Exists(path))
-			{
-				path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Path.GetFileName(path));
-			}
+			if (!File.Exists(path))
+				path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory,
+					Path.IsPathRooted(path) ? Path.GetFileName(path) : path);
 
 			return Path.GetFullPath(path);
 		}

@@ -76,13 +76,12 @@ namespace System.Diagnostics
 		// read counts as nothing.
 		private static int Count(string dir, string pattern)
 		{
-			try { return Directory.GetFileSystemEntries(dir, pattern).Length; }
-			catch (Exception) { return 0; }
+			return Files(dir, pattern).Length;
 		}
 
-		private static string[] Files(string dir)
+		private static string[] Files(string dir, string pattern = "*")
 		{
-			try { return Directory.GetFileSystemEntries(dir); }
+			try { return Directory.GetFileSystemEntries(dir, pattern); }
 			catch (Exception) { return new string[0]; }
 		}
 
