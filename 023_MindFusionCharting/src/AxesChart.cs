@@ -2412,7 +2412,8 @@ namespace MindFusion.Charting
 
         /// <summary>
         /// Builds a label for one axis value. Date axes first undo the normalization: (number +
-        /// origin) × divisor gives back the ticks.
+        /// origin) × divisor gives back the ticks. Numbers are divided by the axis's DivisionCoef
+        /// where it is above 1: 250000 shows as 250 with a coefficient of 1000.
         /// </summary>
         internal string formatData(double number, AxisType axisType)
         {
@@ -2434,7 +2435,7 @@ namespace MindFusion.Charting
                 }
                 else
                 {
-                    temp = formatNumber(number, XAxisSettings.NumberFormat, XAxisSettings.LabelPrefix, XAxisSettings.LabelSuffix);
+                    temp = formatNumber(XAxisSettings.DivisionCoef > 1 ? number / XAxisSettings.DivisionCoef : number, XAxisSettings.NumberFormat, XAxisSettings.LabelPrefix, XAxisSettings.LabelSuffix);
                 }
             }
             else if (axisType == AxisType.YAxis)
@@ -2454,7 +2455,7 @@ namespace MindFusion.Charting
                 }
                 else
                 {
-                    temp = formatNumber(number, YAxisSettings.NumberFormat, YAxisSettings.LabelPrefix, YAxisSettings.LabelSuffix);
+                    temp = formatNumber(YAxisSettings.DivisionCoef > 1 ? number / YAxisSettings.DivisionCoef : number, YAxisSettings.NumberFormat, YAxisSettings.LabelPrefix, YAxisSettings.LabelSuffix);
                 }
             }
             else
@@ -2474,7 +2475,7 @@ namespace MindFusion.Charting
                 }
                 else
                 {
-                    temp = formatNumber(number, Y2AxisSettings.NumberFormat, Y2AxisSettings.LabelPrefix, Y2AxisSettings.LabelSuffix);
+                    temp = formatNumber(Y2AxisSettings.DivisionCoef > 1 ? number / Y2AxisSettings.DivisionCoef : number, Y2AxisSettings.NumberFormat, Y2AxisSettings.LabelPrefix, Y2AxisSettings.LabelSuffix);
                 }
             }
 

@@ -546,7 +546,7 @@ namespace MindFusion.Charting
 							// Percent of the series total; the label is formatted with the X axis
 							// settings before the sign is appended.
 							double fraction = (double)chartData[YN]/valuesSum;
-							string s = chart.formatData(fraction*100, AxisType.XAxis);
+							string s = chart.formatNumber(fraction*100, chart.XAxisSettings.NumberFormat, chart.XAxisSettings.LabelPrefix, chart.XAxisSettings.LabelSuffix);
 							s = s.Insert(s.Length,"%");
 							bbl.label = s;
 							break;

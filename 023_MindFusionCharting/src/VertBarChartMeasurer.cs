@@ -622,8 +622,8 @@ namespace MindFusion.Charting
 
                         // The inner percentage is formatted with the Y axis format, while the top
                         // label uses TopLabelFormat.
-                        String innerStr = chart.formatData(innerData * 100,
-                            AxisType.YAxis);
+                        String innerStr = chart.formatNumber(innerData * 100, chart.YAxisSettings.NumberFormat,
+                            chart.YAxisSettings.LabelPrefix, chart.YAxisSettings.LabelSuffix);
                         innerStr = innerStr.Insert(innerStr.Length, "%");
                         bar.innerLabel = (String)innerStr;
 

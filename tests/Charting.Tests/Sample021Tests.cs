@@ -1,4 +1,5 @@
 using System.Collections;
+using System.Collections.Generic;
 using System.Reflection;
 using MindFusion.Charting.WinForms;
 using MindFusion.Charting.WinForms.Samples.CS.Income;
@@ -20,13 +21,27 @@ namespace Charting.Tests
 			Assert.Equal(371000.0, (double)pie.Data[11]);
 			Assert.Equal(371000.0, (double)((ArrayList)line.YData[0])[11]);
 			Assert.Equal("1995", ((ArrayList)line.XLabels[0])[0].ToString());
+			// The Y axis "in thousands" labels its top income, 371000, as 371.
+			Assert.Contains(371.0.ToString("N"), Labels(line));
+			Assert.DoesNotContain(371000.0.ToString("N"), Labels(line));
 
 			// Reverse axes puts the incomes on the X axis.
 			typeof(MainForm).GetMethod("btReverse_Click", BindingFlags.NonPublic | BindingFlags.Instance)
 				.Invoke(form, new object[] { null, null });
 			Assert.True(line.Horizontal);
 			Assert.Equal(371000.0, (double)((ArrayList)line.XData[0])[11]);
+			Assert.Contains(371.0.ToString("N"), Labels(line));
 			form.Dispose();
+		}
+
+		/// <summary>The texts the control's chart draws.</summary>
+		private static List<string> Labels(LineChart line)
+		{
+			var chart = (MindFusion.Charting.Chart)typeof(LineChart)
+				.GetField("chart", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(line);
+			TextRecordingGraphics recorder = null;
+			CoreCanvas.Draw(chart, g => recorder = new TextRecordingGraphics(g)).Dispose();
+			return recorder.Texts;
 		}
 	}
 }
