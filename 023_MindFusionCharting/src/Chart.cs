@@ -595,11 +595,10 @@ namespace MindFusion.Charting
         /// Checks if a collection of ArrayLists contain only DateTime data.
         /// </summary>
         /// <param name="dataArrays">The ArrayLists to check.</param>
-        /// <returns>True if all objects in the ArrayLists are DateTime.</returns>
+        /// <returns>True if all objects in the ArrayLists are DateTime or date text.</returns>
         protected bool IsDateTime(ArrayList dataArrays)
         {
-            // A single converter is used to parse the string form of any value that is not already
-            // a DateTime.
+            // A single converter is used to parse any value that is text rather than a DateTime.
             TypeConverter tc = TypeDescriptor.GetConverter(DateTime.Now);
             bool valid = true;
             // The check stops at the first value that fails. An empty collection, or one holding
@@ -615,9 +614,9 @@ namespace MindFusion.Charting
                     else
                         try
                         {
-                            // A null element throws inside the try, so it is counted as not a
-                            // date.
-                            tc.ConvertFrom(a.ToString());
+                            // Only text is parsed: a number, whose text such as "2760.2" would
+                            // read as a date, fails the cast, and a null element fails to convert.
+                            tc.ConvertFrom((string)a);
                             valid = true;
                         }
                         catch

@@ -22,6 +22,13 @@ namespace Charting.Tests
 			((DateTimePicker)form.Controls["startDateTimePicker"]).Value = new DateTime(2008, 1, 10);
 			Assert.Equal(new double[] { 2240.65, 5020.00, 1475.30 }, Sales(chart));
 			Assert.Equal(4.0, chart.XAxisSettings.MaxValue);
+
+			// Up to 15 August 2007 the two sales, 2760.2 and 4105.9, read as dates in their text:
+			// they stay numbers, and the chart draws them.
+			((DateTimePicker)form.Controls["startDateTimePicker"]).Value = new DateTime(2007, 1, 10);
+			((DateTimePicker)form.Controls["endDateTimePicker"]).Value = new DateTime(2007, 8, 15);
+			Assert.Equal(new double[] { 2760.20, 4105.90 }, Sales(chart));
+			chart.CreateBitmap().Dispose();
 			form.Dispose();
 		}
 
