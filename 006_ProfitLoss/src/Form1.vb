@@ -16,5 +16,6 @@ Public Class Form1
         ' Rhombus markers for the first series (profit); the loss series gets none.
         Me.LineChart1.Shapes.Add(MindFusion.Charting.Shape.Rhombus)
         Me.LineChart1.Shapes.Add(MindFusion.Charting.Shape.None)
+        Me.LineChart1.UpdateChart()
     End Sub
 End Class

@@ -663,14 +663,15 @@ namespace MindFusion.Charting.WinForms
 
 			hScrollBar.Minimum = 0;
 			// The range is the overflow of the chart beyond the client area plus the thickness of
-			// the opposite bar, so the edge hidden under that bar can still be reached. It is at
-			// least 1, so a chart that fits still gets a valid range. Example: a 1000-pixel chart,
-			// a 600-pixel client and a 17-pixel bar give a Maximum of 417.
-			hScrollBar.Maximum = Math.Max(1, output.Width - ClientRectangle.Width + vScrollBar.Width);
+			// the opposite bar, so the edge hidden under that bar can still be reached, plus
+			// LargeChange - 1, since a scroll bar's Value stops at Maximum - LargeChange + 1. It is
+			// at least 1, so a chart that fits still gets a valid range. Example: a 1000-pixel
+			// chart, a 600-pixel client, a 17-pixel bar and a LargeChange of 10 give a Maximum of 426.
+			hScrollBar.Maximum = Math.Max(1, output.Width - ClientRectangle.Width + vScrollBar.Width + hScrollBar.LargeChange - 1);
 			hScrollBar.Value = 0;
 
 			vScrollBar.Minimum = 0;
-			vScrollBar.Maximum = Math.Max(1, output.Height - ClientRectangle.Height + hScrollBar.Height);
+			vScrollBar.Maximum = Math.Max(1, output.Height - ClientRectangle.Height + hScrollBar.Height + vScrollBar.LargeChange - 1);
 			vScrollBar.Value = 0;
 		}
 

@@ -72,8 +72,22 @@ namespace Charting.Tests
 				int bars = 0;
 				foreach (Control c in chart.Controls)
 					if (c is ScrollBar && c.Visible)
+					{
 						bars++;
+						// Scrolled as far as the bar goes: its Value stops at Maximum - LargeChange + 1.
+						ScrollBar bar = (ScrollBar)c;
+						bar.Value = bar.Maximum - bar.LargeChange + 1;
+					}
 				Assert.Equal(2, bars);
+
+				// The visible part, left of and above the bars, ends with the chart's last column and row.
+				Size visible = new Size(chart.ClientSize.Width - SystemInformation.VerticalScrollBarWidth,
+					chart.ClientSize.Height - SystemInformation.HorizontalScrollBarHeight);
+				using (Bitmap whole = (Bitmap)chart.CreateBitmap())
+				using (Bitmap shown = Paint(chart))
+					for (int y = 0; y < visible.Height; y++)
+						for (int x = 0; x < visible.Width; x++)
+							Assert.Equal(whole.GetPixel(whole.Width - visible.Width + x, whole.Height - visible.Height + y), shown.GetPixel(x, y));
 				form.Dispose();
 			}
 		}

@@ -23,6 +23,19 @@ Public Class Sample006Tests
 			Assert.True(green > 300, "green pixels: " & green)
 			Assert.True(red > 300, "red pixels: " & red)
 		End Using
+
+		' The window already shows the markers that New set (none on the loss line): updating the
+		' chart again changes nothing on screen.
+		Dim shown As New Bitmap(chart.Width, chart.Height)
+		chart.DrawToBitmap(shown, chart.ClientRectangle)
+		chart.UpdateChart()
+		Dim updated As New Bitmap(chart.Width, chart.Height)
+		chart.DrawToBitmap(updated, chart.ClientRectangle)
+		For x As Integer = 0 To shown.Width - 1
+			For y As Integer = 0 To shown.Height - 1
+				Assert.Equal(updated.GetPixel(x, y), shown.GetPixel(x, y))
+			Next
+		Next
 		form.Dispose()
 	End Sub
 
