@@ -22,8 +22,9 @@ namespace Charting.Tests
 			Assert.Equal(371000.0, (double)((ArrayList)line.YData[0])[11]);
 			Assert.Equal("1995", ((ArrayList)line.XLabels[0])[0].ToString());
 			// The Y axis "in thousands" labels its top income, 371000, as 371.
-			Assert.Contains(371.0.ToString("N"), Labels(line));
-			Assert.DoesNotContain(371000.0.ToString("N"), Labels(line));
+			List<string> labels = Labels(line);
+			Assert.Contains(371.0.ToString("N"), labels);
+			Assert.DoesNotContain(371000.0.ToString("N"), labels);
 
 			// Reverse axes puts the incomes on the X axis.
 			typeof(MainForm).GetMethod("btReverse_Click", BindingFlags.NonPublic | BindingFlags.Instance)
