@@ -1422,9 +1422,9 @@ namespace MindFusion.Charting.WinForms
 
 		private void ResetSubTitleFont()
 		{
-			// Unlike the other resets, this stores null rather than DefaultSubTitleFont.
+			// Like the other resets, this stores DefaultSubTitleFont.
 			// ShouldSerializeSubTitleFont calls Equals on that value.
-			theChart.SubTitleFont = null;
+			theChart.SubTitleFont = DefaultSubTitleFont;
 		}
 		/// <summary>
 		///    <para>Indicates whether the value of the <see cref= "SubTitleFont" /> property has changed from its default value.</para>
