@@ -91,12 +91,12 @@ namespace MindFusion.Charting.WinForms
 
         /// <summary>
         /// This maps the chart rectangle from metafile space (metaRect) to client coordinates
-        /// according to ResizeType. pieRect starts empty, so only the offsets and scale factors of
-        /// each mode affect the result.
+        /// according to ResizeType. pieRect starts with metaRect's size at the origin, and each
+        /// mode then offsets and scales it.
         /// </summary>
         internal override System.Drawing.RectangleF CalcChartImageRect()
         {
-            RectangleF pieRect = RectangleF.Empty;
+            RectangleF pieRect = new RectangleF(0, 0, metaRect.Width, metaRect.Height);
             RectangleF resultRect = pieRect;
 
             float scaleX, scaleY;
