@@ -2122,6 +2122,10 @@ namespace MindFusion.Charting
                 axisData = new AxisData();
                 axisData.Number = (double)customSummaries[j];
                 axisData.Text = customSummaries[j + 1].ToString();
+                if (help == this.summaryBrushes.Count)
+                {
+                    help = 0;
+                }
                 if (help != -1)
                 {
                     brush = (Brush)this.summaryBrushes[help];
@@ -2355,7 +2359,10 @@ namespace MindFusion.Charting
                     else if (converter.CanConvertFrom(o.GetType()))
                     {
                         DateTime date = (DateTime)converter.ConvertFrom(o);
-                        arrayValues.Add(double.Parse(date.Ticks.ToString()));
+                        double val = date.Ticks;
+                        val /= decRate;
+                        val -= dateTime;
+                        arrayValues.Add(double.Parse(val.ToString()));
                         continue;
                     }
                 }
@@ -2483,8 +2490,8 @@ namespace MindFusion.Charting
         }
 
         /// <summary>
-        /// Each overload stores the value as a double followed by its text. A null text stores the
-        /// value alone.
+        /// Each overload stores the value as a double followed by its text. A null text stores an
+        /// empty text.
         /// </summary>
         public void AddCustomSummary(int summaryValue, string summaryText)
         {
@@ -2494,6 +2501,10 @@ namespace MindFusion.Charting
             {
                 customSummaries.Add(summaryText);
             }
+            else
+            {
+                customSummaries.Add("");
+            }
         }
         public void AddCustomSummary(double summaryValue, string summaryText)
         {
@@ -2501,6 +2512,10 @@ namespace MindFusion.Charting
             if (summaryText != null)
             {
                 customSummaries.Add(summaryText);
+            }
+            else
+            {
+                customSummaries.Add("");
             }
         }
         public void AddCustomSummary(long summaryValue, string summaryText)
@@ -2511,6 +2526,10 @@ namespace MindFusion.Charting
             {
                 customSummaries.Add(summaryText);
             }
+            else
+            {
+                customSummaries.Add("");
+            }
         }
         public void AddCustomSummary(float summaryValue, string summaryText)
         {
@@ -2519,6 +2538,10 @@ namespace MindFusion.Charting
             if (summaryText != null)
             {
                 customSummaries.Add(summaryText);
+            }
+            else
+            {
+                customSummaries.Add("");
             }
         }
         public Margins PlotAreaMargins
