@@ -785,11 +785,12 @@ namespace MindFusion.Charting
 				if (index < chart.Y2Data.Count)
 					values = chart.Y2Data[index] as ArrayList;
 
-				// This indexes Coordinates directly. It throws when Coordinates is empty and there
-				// are more Y2 series than primary ones.
+				// Y2 points take their X from the primary series at the same index, or from the
+				// last primary series. With no primary coordinates, X stays 0.
 				if (j < chart.Coordinates.Count)
 					old = (PointF[])chart.Coordinates[j];
 				else
+					if (chart.Coordinates.Count > 0)
 					old = (PointF[])chart.Coordinates[chart.Coordinates.Count - 1];
 
 				if (brushIndex >= chart.Y2ChartBrushes.Count)
@@ -798,10 +799,8 @@ namespace MindFusion.Charting
 				if (brushIndex != -1)
 					b = chart.Y2ChartBrushes[brushIndex];
 
-				// Unlike the other passes, this loop runs over the label count, not the point
-				// count. Points past the last label keep their old position, and old2[i] throws if
-				// there are more labels than points.
-				for (int i = 0; i < labels.Count; i++)
+				// The loop runs over the point count. Points past the last label get empty text.
+				for (int i = 0; i < old2.Length; i++)
 				{
 					val = 0;
 					if (i < values.Count)
@@ -968,9 +967,9 @@ namespace MindFusion.Charting
 				if (brushIndex != -1)
 					b = chart.ChartBrushes[brushIndex];
 
-				// This loops over the values, not the coordinates. If there are more values than
-				// points in the series, old[i] throws.
-				for (int i = 0; i < values.Count; i++)
+				// The loop runs over the points in the series. Points past the last value reuse
+				// the last value.
+				for (int i = 0; i < old.Length; i++)
 				{
 					val = 0;
 					if (i < values.Count)
@@ -1050,9 +1049,9 @@ namespace MindFusion.Charting
 				if (brushIndex != -1)
 					b = chart.Y2ChartBrushes[brushIndex];
 
-				// As in PrepareYEmptyData, the loop runs over the value count, so more values than
-				// Y2 points would overrun old2.
-				for (int i = 0; i < values.Count; i++)
+				// As in PrepareYEmptyData, the loop runs over the Y2 points. Points past the last
+				// value reuse the last value.
+				for (int i = 0; i < old2.Length; i++)
 				{
 					val = 0;
 					if (i < values.Count)
