@@ -134,7 +134,7 @@ namespace MindFusion.Charting
 			{
 				foreach (AxisData ad in chart.Y2AxisData)
 				{
-					Brush brush = chart.MultiColoredLabels ? ad.AxisDataBrush.CreateGdiBrush(chart.ChartRect) : chart.YAxisSettings.LabelBrush.CreateGdiBrush(chart.ChartRect);
+					Brush brush = chart.MultiColoredLabels ? ad.AxisDataBrush.CreateGdiBrush(chart.ChartRect) : chart.Y2AxisSettings.LabelBrush.CreateGdiBrush(chart.ChartRect);
 					location = ad.Coordinate;
 					if (chart.Y2AxisSettings.LabelAlignment == StringAlignment.Near)
 					{
@@ -235,7 +235,7 @@ namespace MindFusion.Charting
 						else
 						{
 							tempX = chart.XAxis_StartCoord.X - ad.Coordinate.X;
-							location.X = chart.XAxis_StartCoord.X - tempX;
+							location.X = chart.XAxis_StartCoord.X + tempX;
 						}
 					}
 					drawLabel(ad.Text, location, drawFormat, brush, 0, chart.YAxisSettings.LabelFont);
@@ -576,7 +576,7 @@ namespace MindFusion.Charting
 					{
 						xLabelPoint.X -= labelSize.Width;
 						xDivPoint.X -= divisionSize.Width;
-						xDivPoint.X -= divisionSize.Width;
+						xLabelPoint.X -= divisionSize.Width;
 						xLabelPoint.Y -= labelSize.Height;
 						xDivPoint.Y -= divisionSize.Height;
 					}
@@ -943,11 +943,10 @@ namespace MindFusion.Charting
 					y2DivPoint.X -= chart.Y2AxisSettings.TitleLabelOffset;
 					if (chart.Y2AxisSettings.TitleLabelOrientation == LabelOrientation.InRow)
 					{
-						y2DivPoint.X -= labelSize.Width;
+						y2LabelPoint.X -= labelSize.Width;
 						y2DivPoint.X -= divisionSize.Width;
-						// This step adds the title's width to Y, not its height as other InRow
-						// branches do.
-						y2DivPoint.Y += labelSize.Width;
+						// This step adds the title's height to Y, as other InRow branches do.
+						y2DivPoint.Y += labelSize.Height;
 					}
 					else
 					{
