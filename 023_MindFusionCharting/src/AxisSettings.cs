@@ -869,6 +869,8 @@ public class AxisSettings: ICloneable
 		copy.axisLength = this.axisLength;
 		copy.numFormat = this.numFormat;
 		copy.dateTimeFormat = this.dateTimeFormat;
+		copy.customDateTimeFormat = this.customDateTimeFormat;
+		copy.dataFormat = this.dataFormat;
 		copy.divisionCoef = this.divisionCoef;
 		copy.divisionLabel = this.divisionLabel;
 		copy.divMarkerAlignment = this.divMarkerAlignment;
