@@ -605,7 +605,7 @@ namespace MindFusion.Charting
 			for(int i=0; i<this.xData.Count; i++)
 			{
 				if(this.xData[i] == null)
-					this.xData.RemoveAt(i);
+					this.xData.RemoveAt(i--);
 				else
 				{
 					ArrayList xSeriesArr = this.xData[i] as ArrayList;
@@ -623,7 +623,7 @@ namespace MindFusion.Charting
 			for(int i=0; i<this.yData.Count; i++)
 			{
 				if(this.yData[i] == null)
-					this.yData.RemoveAt(i);
+					this.yData.RemoveAt(i--);
 				else
 				{
 					ArrayList ySeriesArr = this.yData[i] as ArrayList;
@@ -638,7 +638,7 @@ namespace MindFusion.Charting
 			for(int i=0; i<this.y2Data.Count; i++)
 			{
 				if(this.y2Data[i] == null)
-					this.y2Data.RemoveAt(i);
+					this.y2Data.RemoveAt(i--);
 				else
 				{
 					ArrayList y2SeriesArr = this.y2Data[i] as ArrayList;
@@ -653,7 +653,7 @@ namespace MindFusion.Charting
 			for(int i=0; i<this.xLabels.Count; i++)
 			{
 				if(this.xLabels[i] == null)
-					this.xLabels.RemoveAt(i);
+					this.xLabels.RemoveAt(i--);
 				else
 				{
 					ArrayList labelsArr = this.xLabels[i] as ArrayList;
@@ -669,7 +669,7 @@ namespace MindFusion.Charting
 			for(int i=0; i<this.yLabels.Count; i++)
 			{
 				if(this.yLabels[i] == null)
-					this.yLabels.RemoveAt(i);
+					this.yLabels.RemoveAt(i--);
 				else
 				{
 					ArrayList labelsArr = this.yLabels[i] as ArrayList;
@@ -685,7 +685,7 @@ namespace MindFusion.Charting
 			for(int i=0; i<this.y2Labels.Count; i++)
 			{
 				if(this.y2Labels[i] == null)
-					this.y2Labels.RemoveAt(i);
+					this.y2Labels.RemoveAt(i--);
 				else
 				{
 					ArrayList labelsArr = this.y2Labels[i] as ArrayList;
@@ -1369,6 +1369,7 @@ namespace MindFusion.Charting
 				interval = 1;
 			}
 
+			int totalPointsCount = pointsCount;
 			for(int i = 0; i < y2Count; i++)
 			{
 				if(i < y2Data.Count)
@@ -1391,7 +1392,7 @@ namespace MindFusion.Charting
 				if(!bars2D)
 					pointsCount = yArr.Count;
 				else
-					pointsCount = yData.Count == 0 ? 0 : pointsCount / yData.Count;
+					pointsCount = yData.Count == 0 ? 0 : totalPointsCount / yData.Count;
 
 				
 				for(int j=0; j<y2Arr.Count;j++)
