@@ -190,6 +190,7 @@ namespace MindFusion.Charting
 			{
 				foreach(AxisData data in chart.Y2AxisData)
 				{
+					coord = data.Coordinate;
 					Brush brush = chart.MultiColoredLabels ? data.AxisDataBrush.CreateGdiBrush(chart.ChartRect) : chart.LabelBrush.CreateGdiBrush(chart.ChartRect);
 
 					if(chart.Y2AxisSettings.LabelAlignment == StringAlignment.Near)//Near; verticalData is for this case
@@ -201,10 +202,9 @@ namespace MindFusion.Charting
 						coord.X = chart.Y2Axis_StartCoord.X - xShift; 													
 					}
 
-					// Draws at data.Coordinate, so the mirrored coord computed above does not
-					// change the position, only the alignment does; the Y axis font is used for Y2
-					// labels.
-					drawLabel(data.Text, data.Coordinate, axisFormat,brush,0,chart.YAxisSettings.LabelFont);
+					// Draws at coord, which is data.Coordinate mirrored across the Y2 axis for
+					// Near alignment; the Y axis font is used for Y2 labels.
+					drawLabel(data.Text, coord, axisFormat,brush,0,chart.YAxisSettings.LabelFont);
 					brush.Dispose();
 				}				
 			}
