@@ -47,9 +47,9 @@ class CommonMethod
 		PointF bb = l2.beginPnt;
 		PointF ee = l2.endPnt;
 
-		// Rejects two vertical lines, two horizontal lines, and the case of equal begin X with
-		// equal end Y. The first two would otherwise divide zero by zero.
-		if ( b.X == e.X && bb.X == ee.X || b.Y == e.Y && bb.Y == ee.Y || b.X == bb.X && e.Y == ee.Y)
+		// Rejects two vertical lines and two horizontal lines, which would otherwise divide zero
+		// by zero.
+		if ( b.X == e.X && bb.X == ee.X || b.Y == e.Y && bb.Y == ee.Y)
 			return false;
 				
 		// A vertical first line has no finite slope, so x is fixed and y is taken from the second
@@ -121,7 +121,7 @@ class CommonMethod
 		PointF pb1 = l2.beginPnt;
 		PointF pe1 = l2.endPnt;
 
-		if ( pb.X == pe.X && pb1.X == pe1.X || pb.Y == pe.Y && pb1.Y == pe1.Y || pb.X == pb1.X && pe.Y == pe1.Y)
+		if ( pb.X == pe.X && pb1.X == pe1.X || pb.Y == pe.Y && pb1.Y == pe1.Y)
 			return false;
 				
 		if (pb.X == pe.X)
