@@ -172,7 +172,7 @@ namespace MindFusion.Charting
 					PointF firstValue = (PointF)chart.xGridCoords[i];
                     // The left half uses a strict test and the right half uses >=, so a stripe
                     // starting exactly at zero goes to the right half only.
-                    if ((leftPart && firstValue.X > chart.zeroCoord.X) || (!leftPart && firstValue.X >= chart.zeroCoord.X))
+                    if ((leftPart && firstValue.X < chart.zeroCoord.X) || (!leftPart && firstValue.X >= chart.zeroCoord.X))
 					{
 						PointF secondValue = (PointF)chart.xGridCoords[i + 1];
 
