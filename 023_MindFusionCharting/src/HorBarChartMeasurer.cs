@@ -328,7 +328,7 @@ namespace MindFusion.Charting
 			widths += chart.YAxisSettings.LabelOffset;
 			if (isInCol)
 			{
-				for (int i = 0; i < columnIndex; ++i)
+				for (int i = 0; i < rowIndex; ++i)
 				{
 					if (yWidths.Length > i)
 					{
@@ -337,13 +337,13 @@ namespace MindFusion.Charting
 				}
 			}
 			
-			// Here rowIndex picks the slot, which is the reverse of setBarYLabel, because callers
-			// pass the bar count as rowIndex.
+			// Here columnIndex picks the slot, as in setBarYLabel, while callers pass the bar
+			// count as rowIndex.
 			if (isInCol)
 			{
 				tempTopLeft.Y = chart.YAxis_StartCoord.Y + 
 					chart.yAxisLengthCalc - chart.Offset - 
-					rowIndex * (chart.barWidthCalc+chart.distBtwBarsCalc);
+					columnIndex * (chart.barWidthCalc+chart.distBtwBarsCalc);
 			}
 			else 
 			{
@@ -1433,7 +1433,7 @@ namespace MindFusion.Charting
 			}
 			topNear.X -= chart.yDivMarkerLength;
 			topNear.X -= chart.YAxisSettings.LabelOffset;
-			topNear.Y += chart.Offset;
+			topNear.Y -= chart.Offset;
 
 			// In row layout the label is centred on the last countOfBars bars added. There has to
 			// be at least that many bars in the list.
