@@ -1738,7 +1738,7 @@ namespace MindFusion.Charting
 
             if( y2ScatterLabels.Count > 0 )
             {
-                y2ScatterLabels = Utilities.CopyToArrayList( y2ScatterLabels );
+                newChart.y2ScatterLabels = Utilities.CopyToArrayList( y2ScatterLabels );
             }
 
             if( y2ShapeBrushes.Count > 0 )
