@@ -50,13 +50,11 @@ namespace MindFusion.Charting
 		}
 		/// <summary>
 		/// Counterpart of CalculateYAxisCrossPoint for the horizontal axis line (y =
-		/// XAxis_StartCoord.Y). Reads the series from chart.Coordinates by index, so it expects
-		/// coords sorted by descending Y.
+		/// XAxis_StartCoord.Y). It expects coords sorted by descending Y.
 		/// </summary>
-		private PointF CalculateXAxisCrossPoint(int coordsIndex, ref int insertIndex, ref bool containsZero)
+		private PointF CalculateXAxisCrossPoint(PointF[] coords, ref int insertIndex, ref bool containsZero)
 		{
 			PointF crossPoint = new PointF(0,0);
-			PointF[] coords = (PointF[])chart.Coordinates[coordsIndex];
 			for(int i = 0;i<coords.Length-1;i++)
 			{
 				// Screen Y grows downward, so this detects a segment going from below the axis
@@ -69,7 +67,10 @@ namespace MindFusion.Charting
 					crossPoint.Y = chart.XAxis_StartCoord.Y;
 					// Solves y = k*x + l for x. Example: k = 2, l = 10, axis at y = 20 gives x =
 					// 5. A vertical segment makes the divisor in k zero.
-					crossPoint.X = (crossPoint.Y - l)/k;
+					if(coords[i].X == coords[i+1].X)
+						crossPoint.X = coords[i].X;
+					else
+						crossPoint.X = (crossPoint.Y - l)/k;
 					break;
 				}
 				else if(coords[i].Y == chart.XAxis_StartCoord.Y || coords[i+1].Y == chart.XAxis_StartCoord.Y)
@@ -264,7 +265,8 @@ namespace MindFusion.Charting
 
 		/// <summary>
 		/// Adds two markers per summary value, one at each end of the plot span found by
-		/// FindHorEdgePoints. Indices continue after those of all rows already in chart.Scatters.
+		/// FindHorEdgePoints or FindVertEdgePoints. Indices continue after those of all rows
+		/// already in chart.Scatters.
 		/// </summary>
 		public void PrepareSummaryScatter()
 		{
@@ -274,7 +276,10 @@ namespace MindFusion.Charting
 			ArrayList scatList = new ArrayList();
 			PointF topLeft = PointF.Empty;
 			PointF bottomRight = PointF.Empty;
-			this.FindHorEdgePoints(ref topLeft, ref bottomRight);
+			if(chart.Horizontal)
+				this.FindHorEdgePoints(ref topLeft, ref bottomRight);
+			else
+				this.FindVertEdgePoints(ref topLeft, ref bottomRight);
 
 			for(int i = 0; i < chart.summaryValuesHolder.Count; i++)
 			{
@@ -493,10 +498,10 @@ namespace MindFusion.Charting
 					sortData[n] = Math.Abs((double)sortData[n]);
 				}
 				sortData.Sort();
-				// dM is the span of absolute values. Equal values give zero, and the radius
-				// division below then has no finite result.
+				// dM is the span of absolute values. Equal values keep the default of one, so
+				// every bubble gets the minimum radius.
 				double dM = 1;
-				if(sortData.Count > 0)
+				if(sortData.Count > 0 && (double)sortData[sortData.Count-1] != (double)sortData[0])
 					dM = (double)sortData[sortData.Count-1] - (double)sortData[0];
 				if(chart.LabelType == LabelType.Percents)
 				{
@@ -587,7 +592,7 @@ namespace MindFusion.Charting
 				Line line = new Line();
 				if(linePoints.Length > 0)
 					if(linePoints[0].Y>=chart.XAxis_StartCoord.Y && linePoints[linePoints.Length-1].Y <chart.XAxis_StartCoord.Y)
-						zeroPoint = CalculateXAxisCrossPoint(i, ref insertIndex, ref line.ContainsZero);
+						zeroPoint = CalculateXAxisCrossPoint(linePoints, ref insertIndex, ref line.ContainsZero);
 				if(insertIndex!=linePoints.Length+1)
 					line.Coords = new System.Drawing.PointF[linePoints.Length+1];
 				else
@@ -652,7 +657,7 @@ namespace MindFusion.Charting
 				Line line = new Line();
 				if(linePoints.Length > 0)
 					if(linePoints[0].Y>=chart.XAxis_StartCoord.Y && linePoints[linePoints.Length-1].Y <chart.XAxis_StartCoord.Y)
-						zeroPoint = CalculateXAxisCrossPoint(i, ref insertIndex, ref line.ContainsZero);
+						zeroPoint = CalculateXAxisCrossPoint(linePoints, ref insertIndex, ref line.ContainsZero);
 				if(insertIndex!=linePoints.Length+1)
 					line.Coords = new System.Drawing.PointF[linePoints.Length+1];
 				else
