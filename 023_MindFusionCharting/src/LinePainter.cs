@@ -350,12 +350,11 @@ namespace MindFusion.Charting
 						DrawHorAreaShadow(pointIndexes[lineNo] as ArrayList, lineNo,true,true);
 					if ((chart.LineType & LineTypes.Line3D) > 0)
 					{
-						// Both branches draw straight ribbons, so curved 3D lines are not smoothed
-						// in the stacked negative horizontal case.
+						// Straight ribbons without curve, curved ribbons with it.
 						if (!curve)
 							DrawHorLine3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
 						else
-							DrawHorLine3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
+							DrawHorCurve3DCharts(pointIndexes[lineNo] as ArrayList, lineNo);
 
 					}
 				}
@@ -697,7 +696,7 @@ namespace MindFusion.Charting
 			// AddCurve needs at least two points, so one point falls back to AddLines.
 			if (curve && coords.Length>1)
 				path.AddCurve(coords);
-			else
+			else if (coords.Length>0)
 				path.AddLines(coords);
 
 			if (coords.Length>0)
@@ -722,8 +721,9 @@ namespace MindFusion.Charting
 			
 			float b = (float)Math.Sin(2*Math.PI/8);
 			GraphicsPath path = new GraphicsPath();
-			// lineIndexes[0] is read before any check, so an empty index list throws here; callers
-			// only call it for non-empty lists except in the stacked passes.
+			// An empty index list has nothing to fill, so nothing is drawn and false is returned.
+			if (lineIndexes.Count == 0)
+				return drawn;
 			PointF BaseCoord = new PointF(line.Coords[(int)lineIndexes[0]].X, XAxis_StartCoord.Y);
 			PointF EndCoord = new PointF(line.Coords[(int)lineIndexes[lineIndexes.Count-1]].X, XAxis_StartCoord.Y);
 			
