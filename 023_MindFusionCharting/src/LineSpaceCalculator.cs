@@ -261,7 +261,10 @@ namespace MindFusion.Charting
 				maxVal = Math.Max(chart.XAxisSettings.StartDateTime.Ticks, chart.XAxisSettings.EndDateTime.Ticks);
 			}
 			else if (chart.XAxisSettings.StartDateTime != DateTime.MinValue)
+			{
 				minVal = chart.XAxisSettings.StartDateTime.Ticks;
+				maxVal = DateTime.MaxValue.Ticks;
+			}
 			else if (chart.XAxisSettings.EndDateTime != DateTime.MinValue)
 				maxVal = chart.XAxisSettings.EndDateTime.Ticks;
 
@@ -316,7 +319,10 @@ namespace MindFusion.Charting
 				maxVal = Math.Max(chart.YAxisSettings.StartDateTime.Ticks, chart.YAxisSettings.EndDateTime.Ticks);
 			}
 			else if (chart.YAxisSettings.StartDateTime != DateTime.MinValue)
+			{
 				minVal = chart.YAxisSettings.StartDateTime.Ticks;
+				maxVal = DateTime.MaxValue.Ticks;
+			}
 			else if (chart.YAxisSettings.EndDateTime != DateTime.MinValue)
 				maxVal = chart.YAxisSettings.EndDateTime.Ticks;
 
@@ -370,7 +376,10 @@ namespace MindFusion.Charting
 				maxVal = Math.Max(chart.Y2AxisSettings.StartDateTime.Ticks, chart.Y2AxisSettings.EndDateTime.Ticks);
 			}
 			else if (chart.Y2AxisSettings.StartDateTime != DateTime.MinValue)
+			{
 				minVal = chart.Y2AxisSettings.StartDateTime.Ticks;
+				maxVal = DateTime.MaxValue.Ticks;
+			}
 			else if (chart.Y2AxisSettings.EndDateTime != DateTime.MinValue)
 				maxVal = chart.Y2AxisSettings.EndDateTime.Ticks;
 
@@ -679,6 +688,7 @@ namespace MindFusion.Charting
 			float bottomAddLength = 0f;
 			float maxLeftLength = 0f, maxRightLength = 0f;
             float maxTopLength = 0.0f;
+			RectangleF dataLabelRect = chart.plotAreaWLabelsRect;
 
             foreach (ArrayList BubbleList in chart.Bubbles)
 				{
@@ -693,10 +703,9 @@ namespace MindFusion.Charting
                                                           2.0f * b.Radius);
 					// The bubble's bounds include its label so labels sticking out also make room.
 					realRect = RectangleF.Union(realRect, b.labelLayoutRect);
-					RectangleF dataLabelRect = chart.plotAreaWLabelsRect;
 					chart.plotAreaWLabelsRect = RectangleF.Union(chart.plotAreaWLabelsRect, realRect);
-					// Overflow is measured against the area before this bubble was added, so each
-					// length is the extra growth from one bubble; the largest per side is kept.
+					// Overflow is measured against the area before any bubble was added, so each
+					// length is the total growth so far; the largest per side is kept.
 					leftNegativeLength = dataLabelRect.Left - chart.plotAreaWLabelsRect.Left;
 					rightNegativeLength = chart.plotAreaWLabelsRect.Right - dataLabelRect.Right;
 					upNegativeLength = dataLabelRect.Top - chart.plotAreaWLabelsRect.Top;
