@@ -307,7 +307,7 @@ namespace MindFusion.Charting
 				// of the label list. Empty labels get no layout size.
 				if(piece.outerLabel.Length > 0)
 				{
-					piece.outerLabelLayoutRect.Size = getLabelLayoutRectSize(piece.OuterLabel, OuterLabelBorder, outerLabelBorderMargin);
+					piece.outerLabelLayoutRect.Size = getLabelLayoutRectSize(piece.OuterLabel, Border.None, outerLabelBorderMargin);
 					if(OuterLabelBorder != Border.None)
 					{
 						piece.outerLabelLayoutRect.Size =
@@ -344,7 +344,7 @@ namespace MindFusion.Charting
 				
 				if(piece.innerLabel.Length > 0)
 				{
-					piece.innerLabelLayoutRect.Size = getLabelLayoutRectSize(piece.InnerLabel, InnerLabelBorder, innerLabelBorderMargin);
+					piece.innerLabelLayoutRect.Size = getLabelLayoutRectSize(piece.InnerLabel, Border.None, innerLabelBorderMargin);
 					if(InnerLabelBorder != Border.None)
 					{
 						piece.innerLabelLayoutRect.Size = SpaceCalculator.AddLabelBorder(piece.innerLabelLayoutRect.Size,
@@ -519,7 +519,8 @@ namespace MindFusion.Charting
 				if(piece.PieceOut)
 				{
 					RectangleF gp = getOutPiecePos(border, pieceOutPercent, (float)s + (float)piece.Angle / 2.0f);
-					RectangleF ip = getOutPiecePos(innerBorder,  pieceOutPercent, (float)s + (float)piece.Angle / 2.0f);
+					RectangleF ip = innerBorder;
+					ip.Offset(gp.X - border.X, gp.Y - border.Y);
 					path.AddArc(gp, (float)s, (float)piece.Angle);
 					// Reversing the first arc makes the second arc join at the correct end. The
 					// two arcs plus CloseFigure then trace one ring segment instead of a crossing
