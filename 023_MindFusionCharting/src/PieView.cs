@@ -635,7 +635,6 @@ namespace MindFusion.Charting
                                 MoveLable(md, l, dspl);
                             }
                         }
-                        cnt++;
                         mvd++;
                     }
                     else
