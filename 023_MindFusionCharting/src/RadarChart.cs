@@ -98,6 +98,11 @@ namespace MindFusion.Charting
 			ArrayList copy = new ArrayList(data.Count);
 			foreach(IList obj in data)
 			{
+				if(obj == null)
+				{
+					copy.Add(null);
+					continue;
+				}
 				ArrayList objectCopy = new ArrayList(obj.Count);
 				foreach(object val in obj)
 				{
@@ -107,6 +112,17 @@ namespace MindFusion.Charting
 			}
 
 			return copy;
+		}
+
+		/// <summary>
+		/// Returns the n-th non-null item of the list, or null if there is none.
+		/// </summary>
+		private static object nthNonNull(IList list, int n)
+		{
+			foreach(object o in list)
+				if(o != null && n-- == 0)
+					return o;
+			return null;
 		}
 
 		#endregion 
@@ -213,11 +229,12 @@ namespace MindFusion.Charting
 			//return RadarPiece 
 			else if(hittedMember > -1 &&  hittedArray > -1 && hittedArray < data.Count)
 			{
-				ArrayList curArray = data[hittedArray] as ArrayList;	
-				if(hittedMember < curArray.Count && hittedMember < radarPieces.Count)
+				ArrayList curArray = nthNonNull(data, hittedArray) as ArrayList;	
+				object val = curArray == null ? null : nthNonNull(curArray, hittedMember);
+				if(val != null && hittedMember < radarPieces.Count)
 				{
 					RadarPiece rp = radarPieces[hittedMember] as RadarPiece;
-					double dat = (double)curArray[hittedMember];
+					double dat = double.Parse(val.ToString());
 					rp.rValue = dat;
 					// The returned index is flat across all series. It is the sum of the point
 					// counts of the preceding series plus the member index. For example, with
@@ -711,16 +728,18 @@ namespace MindFusion.Charting
 					// This way the outline path follows the arcs only, while the closed wedge is
 					// filled and hit tested.
 					path.AddPath(part, true);
-					PointF to = part.GetLastPoint();
-					part.AddLine(to, center);
-					part.CloseFigure();
+					System.Drawing.Drawing2D.GraphicsPath wedge = 
+						(System.Drawing.Drawing2D.GraphicsPath)part.Clone();
+					PointF to = wedge.GetLastPoint();
+					wedge.AddLine(to, center);
+					wedge.CloseFigure();
 					//set hitted arch
-					if(pathOperator.Invoke(part, br, null))
+					if(pathOperator.Invoke(wedge, br, null))
 					{
 						hittedMember = j;
 						hittedArray = i;
 					}
-					part.Dispose();
+					wedge.Dispose();
 				}
 				path.CloseFigure();
 				pathOperator.Invoke(path, null, pen);
