@@ -155,9 +155,9 @@ namespace MindFusion.Charting
 				}
 				else
 				{
-					// For example, a range of 100 with 3 series gives a span of 25.
+					// For example, a range of 120 gives a span of 20.
 					chart.altAxesCountCalc = 5;
-					chart.spanCalc = range / (chart.Data.Count + 1);
+					chart.spanCalc = range / (chart.altAxesCountCalc + 1);
 				}
 			}
 		}
