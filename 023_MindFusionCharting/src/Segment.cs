@@ -157,8 +157,9 @@ namespace MindFusion.Charting
 			{
 				// Both rectangles get the same pull-out offset along the slice bisector, so the
 				// ring stays concentric.
-				pieRect = getOutPiecePos(pieRect, outCoefficient, angle + sweep / 2); 
-				doughnutRect = getOutPiecePos(doughnutRect, outCoefficient, angle + sweep / 2);
+				RectangleF movedPie = getOutPiecePos(pieRect, outCoefficient, angle + sweep / 2);
+				doughnutRect.Offset(movedPie.X - pieRect.X, movedPie.Y - pieRect.Y);
+				pieRect = movedPie;
 			}
 
 			System.Drawing.Drawing2D.GraphicsPath pathDoughnut = new System.Drawing.Drawing2D.GraphicsPath();
@@ -468,8 +469,9 @@ namespace MindFusion.Charting
 
 			if (pieceOut)
 			{
-				pieRect = getOutPiecePos(pieRect, outCoefficient, pangle + psweep / 2);
-				doughnutRect = getOutPiecePos(doughnutRect, outCoefficient, pangle + psweep / 2);
+				RectangleF movedPie = getOutPiecePos(pieRect, outCoefficient, pangle + psweep / 2);
+				doughnutRect.Offset(movedPie.X - pieRect.X, movedPie.Y - pieRect.Y);
+				pieRect = movedPie;
 			}
 
 			System.Drawing.Drawing2D.GraphicsPath pathInnerWall = new System.Drawing.Drawing2D.GraphicsPath();
