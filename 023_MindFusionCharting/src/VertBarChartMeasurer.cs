@@ -348,9 +348,9 @@ namespace MindFusion.Charting
 
             if (validateXSizes)
             {
-                // Here columnIndex selects the label row whose earlier heights are added, unlike
-                // in setBarXLabel, where rowIndex does.
-                for (int i = 0; i < columnIndex; i++)
+                // As in setBarXLabel, rowIndex selects the label row whose earlier heights are
+                // added.
+                for (int i = 0; i < rowIndex; i++)
                 {
                     // add the widths of the measured before columns 
                     if (xHeights.Length > i)
@@ -365,10 +365,10 @@ namespace MindFusion.Charting
             // corresponding bar
             if (validateXSizes)
             {
-                // Here rowIndex chooses the slot, the reverse of setBarXLabel.
+                // As in setBarXLabel, columnIndex chooses the slot.
                 pnt.X = chart.XAxis_StartCoord.X +
                         chart.Offset +
-                        (rowIndex * (chart.barWidthCalc + chart.distBtwBarsCalc));
+                        (columnIndex * (chart.barWidthCalc + chart.distBtwBarsCalc));
             }
 
 			if(chart.XAxisSettings.LabelAtTheAxis)
@@ -1078,7 +1078,6 @@ namespace MindFusion.Charting
                 for (int i = 0; i < chart.summaryValuesHolder.Count; i++)
                 {
                     AxisData curData = (AxisData)chart.summaryValuesHolder[i];
-                    curCount++;
                     Bar newBar = createBar(curData, 0, curCount);
 
                     // set the brush of the bar
