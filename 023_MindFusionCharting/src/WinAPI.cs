@@ -36,7 +36,7 @@ namespace MindFusion.Charting
 		/// maxCharsCount returns how many characters fit in maxWidth, and partWidths receives the
 		/// cumulative extents.
 		/// </summary>
-		[DllImport("Gdi32.dll", CharSet = CharSet.Auto)]
+		[DllImport("Gdi32.dll", CharSet = CharSet.Auto, EntryPoint = "GetTextExtentExPoint")]
 		public static extern IntPtr
 			GetTextExtentExPointI(IntPtr hdc,
 			string lpString,
