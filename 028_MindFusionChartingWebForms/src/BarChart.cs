@@ -70,8 +70,8 @@ namespace MindFusion.Charting.WebForms
 				bchart.Data.Add(new ArrayList(new double[] {100, 60, 90.5, 73.33}));
 				bchart.XLabels.Add(new ArrayList(new string[] 
 					{ "March", "April", "May", "June" }));
-				// This return skips the axesChart assignment below, so axesChart is set only on
-				// the branch where a chart already existed.
+				// This return skips the axesChart assignment below, so axesChart is set here as well.
+				axesChart = bchart;
 				return;
 			}
 			else
