@@ -333,7 +333,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.BackgroundBrush)
+				if (null == value)
 					this.chart.BackgroundBrush = DefaultBackgroundBrush;
 				else
 					this.chart.BackgroundBrush = value;	
@@ -398,7 +398,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.LabelBrush)
+				if (null == value)
 					this.chart.LabelBrush = DefaultLabelBrush;
 				else
 					this.chart.LabelBrush = value;	
@@ -424,7 +424,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.LabelFont)
+				if (null == value)
 					this.chart.LabelFont = DefaultLabelFont;
 				else
 					this.chart.LabelFont = value;	
@@ -450,7 +450,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.LegendBrush)
+				if (null == value)
 					this.chart.LegendBrush = DefaultLegendBrush;
 				else
 					this.chart.LegendBrush = value;	
@@ -476,7 +476,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.LegendFont)
+				if (null == value)
 					this.chart.LegendFont = DefaultLegendFont;
 				else
 					this.chart.LegendFont = value;	
@@ -527,7 +527,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.LegendPen)
+				if (null == value)
 					this.chart.LegendPen = DefaultLegendPen;
 				else if (this.chart.LegendPen != value)
 					this.chart.LegendPen = value;	
@@ -693,7 +693,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.SubTitleBrush)
+				if (null == value)
 					this.chart.SubTitleBrush = DefaultSubTitleBrush;
 				else
 					this.chart.SubTitleBrush = value;	
@@ -719,7 +719,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.SubTitleFont)
+				if (null == value)
 					this.chart.SubTitleFont = DefaultSubTitleFont;
 				else
 					this.chart.SubTitleFont = value;	
@@ -793,7 +793,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.TitleBrush)
+				if (null == value)
 					this.chart.TitleBrush = DefaultTitleBrush;
 				else
 					this.chart.TitleBrush = value;	
@@ -819,7 +819,7 @@ namespace MindFusion.Charting.WebForms
 			}
 			set
 			{
-				if (null == this.chart.TitleFont)
+				if (null == value)
 					this.chart.TitleFont = DefaultTitleFont;
 				else
 					this.chart.TitleFont = value;	
