@@ -50,6 +50,7 @@ namespace MindFusion.Charting.WebForms
 			{
                 chart = lchart = new MindFusion.Charting.LineChart(
                     LineTypes.Line | LineTypes.Scatter);
+				axesChart = lchart;
 
 				chart.BackgroundBrush = new MindFusion.Drawing.SolidBrush(Color.FromArgb(255, 255, 240));
 				chart.MultiColored = true;
