@@ -550,7 +550,7 @@ namespace MindFusion.Charting.WebForms
 		/// </summary>
 		[System.ComponentModel.Category("Labels")]
 		[System.ComponentModel.Description("Gets or sets the type of labels drawn outside pie pieces.")]
-		[System.ComponentModel.DefaultValue(LabelType.CustomText)]
+		[System.ComponentModel.DefaultValue(LabelType.Empty)]
 		public LabelType OuterLabelType
 		{
 			get 
