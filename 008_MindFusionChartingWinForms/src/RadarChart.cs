@@ -1331,13 +1331,13 @@ namespace MindFusion.Charting.WinForms
 		private MindFusion.Charting.RadarChart chart;
 
 		/// <summary>
-		/// Maps a rectangle from the chart's metafile space (metaRect) into client coordinates
-		/// according to ResizeType. Any ResizeType not listed falls through the switch and returns
-		/// r unchanged.
+		/// Maps the chart's metafile rectangle (metaRect, placed at the origin) into client
+		/// coordinates according to ResizeType. Any ResizeType not listed falls through the switch
+		/// and returns r unchanged.
 		/// </summary>
 		internal override RectangleF CalcChartImageRect()
 		{
-			RectangleF rect = RectangleF.Empty;
+			RectangleF rect = new RectangleF(0, 0, metaRect.Width, metaRect.Height);
 			RectangleF r = rect;
 
 			switch(ResizeType) 
