@@ -258,6 +258,33 @@ namespace Charting.Tests
 		}
 
 		[Fact]
+		public void APulledOutDoughnutPieceKeepsItsRingWidth()
+		{
+			PieChart chart = new PieChart(PieType.Doughnut2D);
+			chart.MultiColored = true;
+			Color[] brushes = { Green, Red, Blue };
+			foreach (Color color in brushes)
+				chart.ChartBrushes.Add(new SolidBrush(color));
+			chart.OuterLabelType = LabelType.Empty;
+			chart.InnerLabelType = LabelType.Empty;
+			chart.Data = new double[] { 50, 25, 25 };
+			// The first piece, the lower half, moves down by 30 of the radius (100); the ring is
+			// 50 wide (DoughnutThickness).
+			chart.PieceOutIndex = 0;
+
+			Bitmap bitmap = CoreCanvas.Draw(chart);
+
+			// The upper half stays in place, so its bounds give the centre.
+			Rectangle upper = CoreCanvas.BoundsOf(bitmap, Red, Blue);
+			int x = upper.Left + upper.Width / 2;
+			int green = 0;
+			for (int y = upper.Bottom; y < bitmap.Height; y++)
+				green += CoreCanvas.Near(bitmap.GetPixel(x, y), Green, 2) ? 1 : 0;
+			Assert.InRange(green, 47, 53);
+			CoreCanvas.AssertColor(Green, bitmap, x, upper.Bottom + 30 + 50 + 3);
+		}
+
+		[Fact]
 		public void RadarChartDrawsEachSeriesInItsBrushToItsValuesAndHitTestsAPiece()
 		{
 			// Settings of the RadarChart control, with a second series.

@@ -158,8 +158,8 @@ namespace Charting.Tests
 			}
 		}
 
-		[Fact]
-		public void SummaryBarsFollowTheDataInTheSummaryBrushesOncePerKind()
+		/// <summary>Three green bars, 20, 40 and 90, on a scale from 0 to their largest.</summary>
+		static BarChart ThreeBars()
 		{
 			BarChart chart = new BarChart(BarType.Single2D);
 			chart.MultiColored = true;
@@ -168,6 +168,13 @@ namespace Charting.Tests
 			chart.YAxisSettings.LabelType = AxisLabelType.AutoScale;
 			chart.Data.Add(new ArrayList(new double[] { 20, 40, 90 }));
 			chart.XLabels.Add(new ArrayList(new string[] { "a", "b", "c" }));
+			return chart;
+		}
+
+		[Fact]
+		public void SummaryBarsFollowTheDataInTheSummaryBrushesOncePerKind()
+		{
+			BarChart chart = ThreeBars();
 			// A kind given twice is drawn once.
 			foreach (Summary summary in new[] { Summary.Average, Summary.Min, Summary.Max, Summary.Average })
 				chart.SummaryValues.Add(summary);
@@ -192,6 +199,50 @@ namespace Charting.Tests
 				if (bars[3 + i].Value < 90)
 					CoreCanvas.AssertColor(Color.White, bitmap, center, top - 3);
 			}
+		}
+
+		[Fact]
+		public void CustomSummariesFollowTheOthersAndWrapTheSummaryBrushes()
+		{
+			BarChart chart = ThreeBars();
+			chart.SummaryValues.Add(Summary.Max);
+			chart.SummaryBrushes.Add(new SolidBrush(Color.Blue));
+			chart.AddCustomSummary(30, "Goal");
+			chart.AddCustomSummary(60, null);
+
+			Bitmap bitmap = CoreCanvas.Draw(chart);
+
+			Bar[] bars = HitBars(chart, 6, 20, 10);
+			Assert.Equal(new double[] { 20, 40, 90, 90, 30, 60 }, bars.Select(b => b.Value));
+			float zero = chart.XAxis_StartCoord.Y;
+			// The Max bar and the first custom one take the one summary brush.
+			for (int i = 3; i < 5; i++)
+				CoreCanvas.AssertColor(Color.Blue, bitmap, chart.XAxis_StartCoord.X + i * 30 + 10, zero - 3);
+		}
+
+		[Fact]
+		public void NullSeriesAreLeftOut()
+		{
+			BarChart bars = ThreeBars();
+			bars.Data.Insert(0, null);
+			bars.Data.Insert(0, null);
+			CoreCanvas.Draw(bars);
+			Assert.Equal(new double[] { 20, 40, 90 }, HitBars(bars, 3, 20, 10).Select(b => b.Value));
+
+			// A radar chart hit-tests its pieces from the data as given: whole numbers, after a
+			// null series.
+			RadarChart radar = new RadarChart(RadarType.Radar2D);
+			radar.ChartBrushes.Add(new SolidBrush(Color.Tomato));
+			radar.Data.Add(null);
+			radar.Data.Add(new ArrayList(new object[] { 90, 60, 80, 20 }));
+			radar.RadiusLength = 120;
+			radar.MinValue = 0;
+			radar.MaxValue = 100;
+			Bitmap bitmap = CoreCanvas.Draw(radar);
+			Rectangle area = CoreCanvas.BoundsOf(bitmap, CoreCanvas.OverWhite(Color.Tomato, 150));
+			RadarPiece piece = radar.HitTest(area.Left + area.Width / 2, area.Top + area.Height / 2) as RadarPiece;
+			Assert.NotNull(piece);
+			Assert.Contains(piece.Value, new double[] { 90, 60, 80, 20 });
 		}
 
 		[Fact]
