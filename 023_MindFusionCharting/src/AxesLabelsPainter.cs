@@ -227,8 +227,7 @@ namespace MindFusion.Charting
 						drawFormat.Alignment = StringAlignment.Near;
 						if (chart.YAxisSettings.LabelAtTheAxis)
 						{
-							// The sign here is the reverse of line 205, so the two branches mirror
-							// in opposite directions.
+							// Mirrors the label across the Y axis, as for the custom Y labels.
 							tempX = chart.YAxis_StartCoord.X - ad.Coordinate.X;
 							location.X = chart.YAxis_StartCoord.X + tempX;
 						}

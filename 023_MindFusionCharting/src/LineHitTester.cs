@@ -181,9 +181,9 @@ namespace MindFusion.Charting
             ArrayList numbers = new ArrayList(settings.Lines.Count);
             bool changed = false;
             ArrayList currentNumbers;
-            // For each line, collects the indexes of points at or below the X axis. Offset widens
-            // the band, so for example an axis at Y 200 with Offset 5 accepts points from Y 205
-            // down.
+            // For each line, collects the indexes of points below the X axis, from where
+            // LinePainter starts the negative half: for example an axis at Y 200 with Offset 5
+            // accepts points from Y 205 down.
             for (int i = 0; i < settings.Lines.Count; i++)
             {
                 line = settings.Lines[i] as Line;
