@@ -2140,10 +2140,6 @@ namespace MindFusion.Charting
                 {
                     help++;
                 }
-                if (help == this.summaryBrushes.Count)
-                {
-                    help = 0;
-                }
             }
         }
 
@@ -2497,52 +2493,24 @@ namespace MindFusion.Charting
         {
             double converted = Double.Parse(summaryValue.ToString());
             customSummaries.Add(converted);
-            if (summaryText != null)
-            {
-                customSummaries.Add(summaryText);
-            }
-            else
-            {
-                customSummaries.Add("");
-            }
+            customSummaries.Add(summaryText == null ? "" : summaryText);
         }
         public void AddCustomSummary(double summaryValue, string summaryText)
         {
             customSummaries.Add(summaryValue);
-            if (summaryText != null)
-            {
-                customSummaries.Add(summaryText);
-            }
-            else
-            {
-                customSummaries.Add("");
-            }
+            customSummaries.Add(summaryText == null ? "" : summaryText);
         }
         public void AddCustomSummary(long summaryValue, string summaryText)
         {
             double converted = Double.Parse(summaryValue.ToString());
             customSummaries.Add(converted);
-            if (summaryText != null)
-            {
-                customSummaries.Add(summaryText);
-            }
-            else
-            {
-                customSummaries.Add("");
-            }
+            customSummaries.Add(summaryText == null ? "" : summaryText);
         }
         public void AddCustomSummary(float summaryValue, string summaryText)
         {
             double converted = Double.Parse(summaryValue.ToString());
             customSummaries.Add(converted);
-            if (summaryText != null)
-            {
-                customSummaries.Add(summaryText);
-            }
-            else
-            {
-                customSummaries.Add("");
-            }
+            customSummaries.Add(summaryText == null ? "" : summaryText);
         }
         public Margins PlotAreaMargins
         {

@@ -715,15 +715,15 @@ namespace MindFusion.Charting
 		internal bool DrawVertArea(ArrayList lineIndexes, int lineIndex)
 		{
 			bool drawn = false;
+			// An empty index list has nothing to fill, so nothing is drawn and false is returned.
+			if (lineIndexes.Count == 0)
+				return drawn;
 
 			Line line = lines[lineIndex] as Line;
 			PointF[] coords = new PointF[lineIndexes.Count];
 			
 			float b = (float)Math.Sin(2*Math.PI/8);
 			GraphicsPath path = new GraphicsPath();
-			// An empty index list has nothing to fill, so nothing is drawn and false is returned.
-			if (lineIndexes.Count == 0)
-				return drawn;
 			PointF BaseCoord = new PointF(line.Coords[(int)lineIndexes[0]].X, XAxis_StartCoord.Y);
 			PointF EndCoord = new PointF(line.Coords[(int)lineIndexes[lineIndexes.Count-1]].X, XAxis_StartCoord.Y);
 			
