@@ -124,15 +124,15 @@ namespace MindFusion.Charting
 					{
 						x1 += chart.legend.labelColumnWidths[curColumn];
 					}
+
+					chart.legend.XGridCoords.Add(x1);
+					
                     // With a fixed width the gap was never added to the label positions, so it is
-                    // taken back here and the line still sits at the end of the column.
+                    // taken back here; the line above sits at the end of the column.
                     if (!float.IsNaN(chart.LegendWidth))
                     {
                         x1 -= chart.legend.DistBtwLabelCols;
                     }
-
-					chart.legend.XGridCoords.Add(x1);
-					
 					x1 += chart.legend.DistBtwLabelCols;
 				}		
 			}
