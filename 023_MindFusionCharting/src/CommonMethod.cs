@@ -32,10 +32,9 @@ class CommonMethod
 	}
 	
 	/// <summary>
-	/// The crossingPoint parameter is passed by value, so the point computed here is not visible to
-	/// the caller; only the bool result is returned.
+	/// Also hands the crossing point back through crossingPoint.
 	/// </summary>
-	internal static bool LinesCrossing(Pointer l1, Pointer l2, PointF crossingPoint)
+	internal static bool LinesCrossing(Pointer l1, Pointer l2, ref PointF crossingPoint)
 	{
 
 		bool res = false;

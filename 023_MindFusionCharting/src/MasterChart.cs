@@ -343,19 +343,19 @@ namespace MindFusion.Charting
 			if (CommonMethod.LinesCrossing(ll, l) || CommonMethod.LinesCrossing(lr, l) || CommonMethod.LinesCrossing(lt, l) || CommonMethod.LinesCrossing(ld, l))
 			{
 				PointF pf_c = new PointF(0, 0);
-				if (CommonMethod.LinesCrossing(ll, l, pf_c))
+				if (CommonMethod.LinesCrossing(ll, l, ref pf_c))
 				{
 					crossingPoint_ls.Add(pf_c);
 				}
-				if (CommonMethod.LinesCrossing(lr, l, pf_c))
+				if (CommonMethod.LinesCrossing(lr, l, ref pf_c))
 				{
 					crossingPoint_ls.Add(pf_c);
 				}
-				if (CommonMethod.LinesCrossing(lt, l, pf_c))
+				if (CommonMethod.LinesCrossing(lt, l, ref pf_c))
 				{
 					crossingPoint_ls.Add(pf_c);
 				}
-				if (CommonMethod.LinesCrossing(ld, l, pf_c))
+				if (CommonMethod.LinesCrossing(ld, l, ref pf_c))
 				{
 					crossingPoint_ls.Add(pf_c);
 				} return true;
