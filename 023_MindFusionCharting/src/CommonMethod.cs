@@ -89,10 +89,9 @@ class CommonMethod
 
 	
 			// The point lies on a segment only when its distances to both ends add up to the
-			// segment length. The 0.00001 tolerance is tight for float math, so near-end hits may
-			// be missed.
-			if (Math.Abs (l1.length - (DistanceBetweenPoints(crossingPoint,b) + DistanceBetweenPoints(crossingPoint,e))) <= 0.00001)
-				if (System.Math.Abs (l2.length - (DistanceBetweenPoints(crossingPoint,bb) + DistanceBetweenPoints(crossingPoint,ee))) <= 0.00001)
+			// segment length, within 0.01 for the rounding of float math.
+			if (Math.Abs (l1.length - (DistanceBetweenPoints(crossingPoint,b) + DistanceBetweenPoints(crossingPoint,e))) <= 0.01)
+				if (System.Math.Abs (l2.length - (DistanceBetweenPoints(crossingPoint,bb) + DistanceBetweenPoints(crossingPoint,ee))) <= 0.01)
 					return true;
 				else 
 					return false;
@@ -156,9 +155,9 @@ class CommonMethod
 			PointF p = new PointF(x, y);
 
 	
-			if (Math.Abs (l1.length - (DistanceBetweenPoints(p,pb) + DistanceBetweenPoints(p,pe))) <= 0.00001)
+			if (Math.Abs (l1.length - (DistanceBetweenPoints(p,pb) + DistanceBetweenPoints(p,pe))) <= 0.01)
 
-				if (Math.Abs (l2.length - (DistanceBetweenPoints(p,pb1) + DistanceBetweenPoints(p,pe1))) <= 0.00001)
+				if (Math.Abs (l2.length - (DistanceBetweenPoints(p,pb1) + DistanceBetweenPoints(p,pe1))) <= 0.01)
 					return true;
 				else 
 					return false;
