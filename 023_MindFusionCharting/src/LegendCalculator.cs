@@ -127,13 +127,12 @@ namespace MindFusion.Charting
 
 					chart.legend.XGridCoords.Add(x1);
 					
-                    // With a fixed width the gap was never added to the label positions, so it is
-                    // taken back here; the line above sits at the end of the column.
-                    if (!float.IsNaN(chart.LegendWidth))
+                    // With a fixed width the columns have no gap between them, as in the label
+                    // positions.
+                    if (float.IsNaN(chart.LegendWidth))
                     {
-                        x1 -= chart.legend.DistBtwLabelCols;
+                        x1 += chart.legend.DistBtwLabelCols;
                     }
-					x1 += chart.legend.DistBtwLabelCols;
 				}		
 			}
 			
